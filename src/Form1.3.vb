@@ -1,0 +1,366 @@
+Imports System
+Imports System.IO
+Imports System.Xml
+Imports System.Xml.Linq
+Imports System.Linq
+Imports System.Drawing
+Imports System.Runtime.InteropServices
+Imports IMDBDLL
+
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Const API_KEY As String = "YOUR_TMDB_API_KEY"
+
+    'multiple fanart members
+
+    ''' <summary>
+    ''' The id is a Short, so only ids up to 32767 can be requested.
+    ''' </summary>
+    Private Function getMovieInfo(ByVal id As Short)
+        Try
+            Dim request As System.Net.HttpWebRequest
+            ' The settings URL takes the API key as {0} and the id as {1}.
+            request = DirectCast(System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, id.ToString)), System.Net.HttpWebRequest)
+            Log("Getting Movie Info")
+            Dim response As System.Net.HttpWebResponse = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            Dim myStream As IO.Stream = response.GetResponseStream
+
+            Log("Movie Info Received")
+            Dim doc As XDocument = New XDocument
+            Dim xReader As New System.Xml.XmlTextReader(myStream)
+
+            doc = XDocument.Load(xReader)
+
+            Dim xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
+                         Select el
+            Dim e1 As XElement = xQuery.ElementAt(0)
+
+            Dim sTitle, sSummary, sRating, sRunTime As String
+            sTitle = e1.Element("name").Value
+            sSummary = e1.Element("overview").Value
+            ' Rounded to two decimals, e.g. "6.125" gives "6.12" under banker's rounding.
+            sRating = Math.Round(CDbl(e1.Element("rating").Value), 2).ToString
+            sRunTime = e1.Element("runtime").Value
+            Dim xQuery2 = From jel In xQuery.Elements("images").Elements("image")
+                          Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "backdrop"
+                          Select jel
+
+            Dim xQuery3 = From jel In xQuery.Elements("images").Elements("image")
+                          Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "poster"
+                          Select jel
+
+
+            Log("Getting Backdrop")
+
+            ' ElementAtOrDefault gives Nothing when there is no original backdrop. Reading its
+            ' attribute then throws, and the error ends up in the message box.
+            request = DirectCast(System.Net.WebRequest.Create(xQuery2.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
+            response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            Dim bmpBackdrop As New Bitmap(response.GetResponseStream)
+
+            Log("Getting Poster")
+            request = DirectCast(System.Net.WebRequest.Create(xQuery3.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
+            response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            Dim bmpPoster As New Bitmap(response.GetResponseStream)
+            Log("Generating Image")
+            generateImage(bmpPoster, bmpBackdrop, sTitle, sSummary, sRunTime, sRating)
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Function
+
+    Private Function getMovieInfoIMDB(ByVal title As IMDBDLL.IMDbTitle)
+        Try
+            currentTitle = title
+            Dim request As System.Net.HttpWebRequest
+            request = DirectCast(System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, title.ID)), System.Net.HttpWebRequest)
+            Log("Getting Movie Info")
+            Dim response As System.Net.HttpWebResponse = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            Dim myStream As IO.Stream = response.GetResponseStream
+
+            Log("Movie Info Received")
+            Dim doc As XDocument = New XDocument
+            Dim xReader As New System.Xml.XmlTextReader(myStream)
+
+            doc = XDocument.Load(xReader)
+
+            Dim xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
+                         Select el
+            ' ElementAt(0) throws when the reply has no movie element at all. The general handler
+            ' at the end then logs the message.
+            Dim e1 As XElement = xQuery.ElementAt(0)
+            ' CStr of an element is all of its text joined together. A reply containing "Nothing
+            ' found" means the database has no match, so e1 is cleared and every field below falls
+            ' back to the IMDb values only.
+            If CStr(e1).IndexOf("Nothing found") <> -1 Then
+                e1 = Nothing
+            End If
+            If Not e1 Is Nothing Then
+                Dim sID As String = e1.Element("id").Value
+                request = DirectCast(System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, sID)), System.Net.HttpWebRequest)
+                response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+                myStream = response.GetResponseStream
+
+                xReader = New System.Xml.XmlTextReader(myStream)
+                doc = XDocument.Load(xReader)
+                currentDoc = doc
+                xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
+                         Select el
+                e1 = xQuery.ElementAt(0)
+            End If
+
+            txtTitle.Text = title.Title
+            txtSummary.Text = title.Plot.Replace("|", "")
+            txtRating.Text = title.Rating
+            txtRunTime.Text = title.Runtime
+            Dim skipMovie As Boolean = False
+            ' VB treats an empty string as equal to Nothing, so an empty IMDb value also falls
+            ' back to the database value.
+            If currentTitle.Title <> Nothing Then
+                ' Turns the encoded apostrophe entity in IMDb titles back into a plain apostrophe.
+                currentTitle.Title = currentTitle.Title.Replace("&#x27;", "'")
+                txtTitle.Text = currentTitle.Title
+            ElseIf Not e1 Is Nothing Then
+                txtTitle.Text = e1.Element("name").Value
+            End If
+
+            If currentTitle.Plot <> Nothing Then
+                txtSummary.Text = currentTitle.Plot.Replace("|", "")
+            ElseIf Not e1 Is Nothing Then
+                txtSummary.Text = e1.Element("overview").Value
+            End If
+            If currentTitle.Rating <> Nothing Then
+                txtRating.Text = currentTitle.Rating
+            ElseIf Not e1 Is Nothing Then
+
+                ' The rating is rounded to two decimals, e.g. "7.456" gives "7.46".
+                txtRating.Text = (Math.Round(CDbl(e1.Element("rating").Value), 2)).ToString
+            End If
+            If currentTitle.Runtime <> Nothing Then
+                txtRunTime.Text = currentTitle.Runtime
+            ElseIf Not e1 Is Nothing Then
+
+                txtRunTime.Text = e1.Element("runtime").Value
+            End If
+            ' Names are appended to whatever the box already holds, each followed by ", ", so the
+            ' text ends with a trailing ", ".
+            If Not currentTitle.Actors Is Nothing Then
+                For Each chActor As IMDbActor In currentTitle.Actors
+
+                    txtActors.Text = txtActors.Text + chActor.Name + ", "
+
+                Next
+            Else
+                Dim xqueryResults = From jel In xQuery.Elements("cast").Elements("person")
+                                    Where jel.Attribute("job").Value = "Actor"
+                                    Select jel
+
+                For Each chActor In xqueryResults
+                    txtActors.Text = txtActors.Text + chActor.Attribute("name").Value + ", "
+                Next
+            End If
+            If Not currentTitle.Genres Is Nothing Then
+                For Each chGenre As String In currentTitle.Genres
+                    txtGenres.Text = txtGenres.Text + chGenre + ", "
+                Next
+            End If
+            If Not currentTitle.Directors Is Nothing Then
+                For Each chDirector As IMDbDirCrea In currentTitle.Directors
+                    txtDirectors.Text = txtDirectors.Text + chDirector.Name + ", "
+                Next
+            Else
+                Dim xqueryResults = From jel In xQuery.Elements("cast").Elements("person")
+                                    Where jel.Attribute("job").Value = "Director"
+                                    Select jel
+
+                For Each chDirector In xqueryResults
+                    txtDirectors.Text = txtDirectors.Text + chDirector.Attribute("name").Value + ", "
+                Next
+
+            End If
+            If currentTitle.Year <> Nothing Then
+                txtYear.Text = currentTitle.Year
+
+            End If
+
+            Dim xQuery2 = From jel In xQuery.Elements("images").Elements("image")
+                          Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "backdrop"
+                          Select jel
+
+            Dim xQuery3 = From jel In xQuery.Elements("images").Elements("image")
+                          Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "poster"
+                          Select jel
+            Dim bmpBackdrop As Bitmap = Nothing
+            ' With no original backdrop, the DefaultBackdrop file is used. Without that setting
+            ' the movie is skipped, but the poster is still fetched below.
+            If xQuery2.Count = 0 Then
+                If My.Settings.DefaultBackdrop <> Nothing Then
+                    Log("No Backdrops available from theMovieDB.org. Using Default.")
+                    bmpBackdrop = New Bitmap(My.Settings.DefaultBackdrop)
+                Else
+                    Log("No Backdrops available from theMovieDB.org. No Default setup so skipping movie.")
+                    skipMovie = True
+                End If
+            Else
+                Log("Getting Backdrop")
+                request = DirectCast(System.Net.WebRequest.Create(xQuery2.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
+
+                response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+                bmpBackdrop = New Bitmap(response.GetResponseStream)
+                If iFanartCount > 0 Then
+                    'Collect Art
+                    Dim xqueryFanartResults = From jel In xQuery.Elements("images").Elements("image")
+                                              Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "backdrop"
+                                              Select jel
+
+
+                    ' The bounds are inclusive, so iFanartCount + 1 indexes are tried. The Count
+                    ' check skips indexes the movie has no image for.
+                    For i = 0 To iFanartCount
+                        If xqueryFanartResults.Count > i Then
+                            Log("Getting Fanart " + (i + 1).ToString)
+                            request = DirectCast(System.Net.WebRequest.Create(xqueryFanartResults(i).Attribute("url").Value), System.Net.HttpWebRequest)
+                            response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+                            ' Only indexes 0 to 2 have a slot to land in.
+                            Select Case i
+                                Case 0
+                                    bmpFanArt1 = New Bitmap(response.GetResponseStream)
+                                Case 1
+                                    bmpFanArt2 = New Bitmap(response.GetResponseStream)
+                                Case 2
+                                    bmpFanArt3 = New Bitmap(response.GetResponseStream)
+                            End Select
+
+                        End If
+                    Next
+                End If
+            End If
+            ' When the database has no poster, the IMDb cover URL is the only fallback. Without it
+            ' the movie is skipped.
+            If xQuery3.Count = 0 Then
+                If title.CoverURL <> Nothing Then
+                    Log("No Poster available on theMovieDB.org for this movie. Attempting to get IMDB Poster")
+                    request = DirectCast(System.Net.WebRequest.Create(title.CoverURL), System.Net.HttpWebRequest)
+                    response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+                    createdCover = New Bitmap(response.GetResponseStream)
+                Else
+                    Log("No Posters available on either IMDB or theMovieDB.org.Skipping Movie")
+                    skipMovie = True
+
+                End If
+
+            Else
+                Log("Getting Poster")
+                request = DirectCast(System.Net.WebRequest.Create(xQuery3.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
+                response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+                createdCover = New Bitmap(response.GetResponseStream)
+
+            End If
+            If Not skipMovie Then
+                If My.Settings.AnalyseMKVs = True Then
+                    Dim diVideo As New IO.DirectoryInfo(currentBatchDirec)
+                    Dim sFirstMovieFile = ""
+
+                    Dim PossibleMovieFilesList As New List(Of System.IO.FileInfo)
+                    ' GetFiles with a pattern searches only the top folder, not subfolders.
+                    PossibleMovieFilesList.AddRange(diVideo.GetFiles("*.mkv"))
+                    PossibleMovieFilesList.AddRange(diVideo.GetFiles("*.avi"))
+                    PossibleMovieFilesList.AddRange(diVideo.GetFiles("*.iso"))
+                    PossibleMovieFilesList.AddRange(diVideo.GetFiles("*.vob"))
+                    Dim lSize As Int64 = 0
+
+                    For Each movieFile As FileInfo In PossibleMovieFilesList
+
+                        ' The largest file wins. Because the comparison is strict, a tie keeps the
+                        ' earlier file in mkv, avi, iso, vob order, and zero-length files are
+                        ' never picked.
+                        If movieFile.Length > lSize Then
+                            sFirstMovieFile = movieFile.FullName
+                            lSize = movieFile.Length
+                        End If
+                    Next
+                    ' An empty folder leaves the name as "", which equals Nothing in VB, so no
+                    ' video inspection happens.
+                    If sFirstMovieFile <> Nothing Then
+                        getVideoInfo(sFirstMovieFile)
+                    End If
+                End If
+
+                Log("Generating Image")
+
+                ' Keeps the backdrop in a form field so it outlives this call.
+                bmpBatchBackdrop = bmpBackdrop
+                ' Unchecked uses the template at sDefaultTemplatePath. Checked draws the image
+                ' from the text boxes, including any edits made to them.
+                If chkUseOriginal.Checked = False Then
+                    createdImage = ApplyTemplate(sDefaultTemplatePath, bmpBackdrop, createdCover)
+
+                Else
+                    createdImage = generateImage(createdCover, bmpBackdrop, txtTitle.Text, txtSummary.Text, txtRunTime.Text, txtRating.Text)
+
+                End If
+
+            End If
+            iRetryCount = 0
+
+        Catch webEx As Net.WebException
+            ' Retries call the whole method again from the top, so every lookup and download
+            ' repeats. iRetryCount only goes back to 0 on success or after the tenth failure,
+            ' which gives at most 11 attempts per title.
+            If iRetryCount < 10 Then
+                iRetryCount += 1
+                Log(webEx.Message + vbCrLf + "Retrying " + iRetryCount.ToString + " of 10.")
+                getMovieInfoIMDB(title)
+            Else
+                Log(webEx.Message + vbCrLf + " I have tried 10 times to get this movie and it isnt happening. Sorry :(")
+                iRetryCount = 0
+            End If
+
+        Catch ex As Exception
+            Log(ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Removes the first "(" through the first ")" inclusive. For "Alien (1979)", left is 6, right
+    ''' is 11 and total is 5, so 6 characters go and "Alien " is left with its trailing space. A
+    ''' name with no "(" returns "".
+    ''' </summary>
+    Private Function stripMovieName(ByVal sMovieName As String) As String
+        Dim sGoodName As String = ""
+        Dim iBracketLeft As Integer = 0
+        Dim iBracketRight As Integer = 0
+        Dim iBracketTotal As Integer = 0
+        Try
+            iBracketLeft = sMovieName.IndexOf("(")
+            If iBracketLeft <> -1 Then
+                iBracketRight = sMovieName.IndexOf(")")
+                ' A ")" missing or placed before "(" makes the count invalid. Remove then throws
+                ' and the function returns Nothing after the message box.
+                iBracketTotal = iBracketRight - iBracketLeft
+                sGoodName = sMovieName.Remove(iBracketLeft, iBracketTotal + 1)
+            End If
+            stripMovieName = sGoodName
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Function
+
+    Private Sub Log(ByVal sMsg As String)
+        Try
+            txtStatus.AppendText(sMsg + Chr(13) + Chr(10))
+
+            ' The web calls block the UI thread, so this pumps messages to let the status box
+            ' repaint. Other queued UI events can run here too.
+            Application.DoEvents()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+
+    End Sub
+
+
+End Class

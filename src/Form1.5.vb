@@ -1,0 +1,546 @@
+Imports System
+Imports System.Collections.Generic
+Imports System.Drawing
+Imports System.Drawing.Imaging
+Imports System.IO
+Imports System.ComponentModel
+Imports System.Threading
+Imports System.Xml
+Imports IMDBDLL
+Imports VB = Microsoft.VisualBasic
+Imports System.Runtime.InteropServices
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Private Sub previewNewTemplate(ByVal sTemplatePath As String)
+        Try
+            ' The sample movie folder sits beside the executable. A preview is only drawn when its
+            ' Movie_Info.xml exists, and backdrop.jpg and cover.jpg must also be there.
+            Dim sTestSource As New KeyValuePair(Of String, String)(Path.GetDirectoryName(Application.ExecutablePath) & "\Sample\", "")
+
+            If System.IO.File.Exists(sTestSource.Key & "\Movie_Info.xml") Then
+                LoadXML(sTestSource.Key & "\Movie_Info.xml")
+                Dim backdropImage As Bitmap = New Bitmap(sTestSource.Key & "\backdrop.jpg")
+                Dim cover As Bitmap = New Bitmap(sTestSource.Key & "\cover.jpg")
+
+                If System.IO.File.Exists(sTestSource.Key & "\fanart1.jpg") Then
+                    bmpFanArt1 = New Bitmap(sTestSource.Key & "\fanart1.jpg")
+                Else
+                    bmpFanArt1 = Nothing
+                End If
+
+                If System.IO.File.Exists(sTestSource.Key & "\fanart2.jpg") Then
+                    bmpFanArt2 = New Bitmap(sTestSource.Key & "\fanart2.jpg")
+                Else
+                    bmpFanArt2 = Nothing
+                End If
+
+                If System.IO.File.Exists(sTestSource.Key & "\fanart3.jpg") Then
+                    bmpFanArt3 = New Bitmap(sTestSource.Key & "\fanart3.jpg")
+                Else
+                    bmpFanArt3 = Nothing
+                End If
+
+                ' Fixed sample icons are used only for the preview. They are cleared afterwards so
+                ' they are not drawn onto real sheets.
+                bmpVideoResolution = My.Resources.Images.HD_1080P_1
+                bmpAudioFormat = My.Resources.Images.DTS_white
+
+                createdImage = ApplyTemplate(sTemplatePath, backdropImage, cover)
+                pbPreview.Image = createdImage
+                ' The preview is written next to the template. For example,
+                ' "C:\T\Blue\Template.xml" gives "C:\T\Blue\wdtv_preview.jpg".
+                createdImage.Save(sTemplatePath.Replace("Template.xml", "") & "wdtv_preview.jpg")
+
+                Application.DoEvents()
+
+                bmpVideoResolution = Nothing
+                bmpAudioFormat = Nothing
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnMakeDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMakeDefault.Click
+        Try
+            For Each i As ListViewItem In lstTemplates.Items
+                i.BackColor = Color.White
+                i.SubItems(1).Text = i.SubItems(1).Text.Replace("*", "")
+            Next
+
+            ' A template must be selected first, or SelectedIndices(0) raises into the catch. The
+            ' loop above clears every SkyBlue colour and star first, so only one default remains.
+            lstTemplates.Items(lstTemplates.SelectedIndices(0)).BackColor = Color.SkyBlue
+            ' The path is read before the star is added on the next line, so sDefaultTemplatePath
+            ' holds the plain path.
+            sDefaultTemplatePath = lstTemplates.Items(lstTemplates.SelectedIndices(0)).SubItems(1).Text
+            lstTemplates.Items(lstTemplates.SelectedIndices(0)).SubItems(1).Text = "*" & lstTemplates.Items(lstTemplates.SelectedIndices(0)).SubItems(1).Text
+            saveTemplates()
+            cboTemplates.SelectedIndex = getDefualtLocation()
+            cboApplyNewTemplate.SelectedIndex = getDefualtLocation()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub saveTemplates()
+        Try
+            Dim s As String = ""
+            For Each i As ListViewItem In lstTemplates.Items
+                ' Each path ends with ";", so the saved string ends with an empty entry.
+                ' loadSavedTemplates skips it through its Nothing check.
+                s &= i.SubItems(1).Text & ";"
+            Next
+            My.Settings.SavedTemplates = s
+            My.Settings.Save()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Function getDefualtLocation()
+        Dim oItem As Object
+        Try
+            ' Returns the index of the first SkyBlue item, or 0 when no item is SkyBlue, because
+            ' FirstOrDefault over Integer indexes yields 0. Callers then select the first
+            ' template.
+            oItem = (From li As ListViewItem In (From i As Object In lstTemplates.Items Select CType(i, ListViewItem)).Where(Function(y) y.BackColor = Color.SkyBlue) Select li.Index).FirstOrDefault
+            Return oItem
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Function
+
+    Private Sub loadSavedTemplates()
+        Try
+            Dim sSaved As String = My.Settings.SavedTemplates
+            Dim sLists() As String = sSaved.Split(";")
+            For Each s As String In sLists
+                If Not s = Nothing Then
+                    Dim sDisplayText As String = ""
+                    Dim sTemp() As String = s.Split("\")
+                    ' The display name is the folder that holds the template file. For example,
+                    ' "C:\T\Blue\Template.xml" splits into four parts and shows "Blue". A path
+                    ' with no backslash makes the index -1 and is reported by the catch.
+                    sDisplayText = sTemp(sTemp.Length - 2)
+                    Dim item As New ListViewItem
+                    item.Text = sDisplayText
+                    item.SubItems.Add(s)
+                    ' A leading star marks the saved default. The list text keeps the star, and
+                    ' only sDefaultTemplatePath has it removed.
+                    If Not s.IndexOf("*") = -1 Then
+                        item.BackColor = Color.SkyBlue
+                        sDefaultTemplatePath = s.Replace("*", "")
+                    End If
+                    lstTemplates.Items.Add(item)
+                End If
+            Next
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveTemplate.Click
+        Try
+            lstTemplates.Items.RemoveAt(lstTemplates.SelectedIndices(0))
+            saveTemplates()
+            ' Clearing DataSource first makes the combo rebind to the changed item list. If the
+            ' removed item was the default, getDefualtLocation falls back to index 0.
+            cboTemplates.DataSource = Nothing
+            cboTemplates.DataSource = lstTemplates.Items
+            cboTemplates.DisplayMember = "Text"
+            cboTemplates.SelectedIndex = getDefualtLocation()
+
+            cboApplyNewTemplate.DataSource = Nothing
+            cboApplyNewTemplate.DataSource = lstTemplates.Items
+            cboApplyNewTemplate.DisplayMember = "Text"
+            cboApplyNewTemplate.SelectedIndex = getDefualtLocation()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub chkUseOriginal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUseOriginal.CheckedChanged
+        If chkUseOriginal.Checked = True Then
+            lstTemplates.Enabled = False
+            cboTemplates.Visible = False
+            lblTemplates.Visible = False
+        Else
+            lblTemplates.Visible = True
+            lstTemplates.Enabled = True
+            cboTemplates.Visible = True
+        End If
+        ' The setting is saved at once, so the choice survives a restart.
+        My.Settings.UseOriginal = chkUseOriginal.Checked
+        My.Settings.Save()
+    End Sub
+
+    Private Sub LoadXML(ByVal sXMLPath As String)
+        Try
+            'Create a new XDocument object.
+            Dim xDoc As New Xml.Linq.XDocument
+            Dim xmlFile As New XmlTextReader(sXMLPath)
+            ' With no resolver, the reader does not fetch external DTDs or entities named in the
+            ' file.
+            xmlFile.XmlResolver = Nothing
+            xDoc = xDoc.Load(xmlFile)
+
+            'Get the Movie_Info node.
+            Dim movieInfoNode = From p In xDoc.Elements("Movie") Select p
+
+            ' The root element must be <Movie>; otherwise ElementAt(0) raises into the catch.
+            Dim moviInfoXML As Xml.Linq.XElement = movieInfoNode.ElementAt(0)
+            currentTitle = New IMDbTitle
+            With currentTitle
+                ' Title, Year, Plot, Runtime and Rating must be present. A missing one raises at
+                ' that line, so the boxes after it keep their old text.
+                txtTitle.Text = moviInfoXML.Attribute("Title").Value.ToString
+                txtYear.Text = moviInfoXML.Attribute("Year").Value.ToString
+                txtSummary.Text = moviInfoXML.Attribute("Plot").Value.ToString
+                txtRunTime.Text = moviInfoXML.Attribute("Runtime").Value.ToString
+                txtRating.Text = moviInfoXML.Attribute("Rating").Value.ToString
+
+                ' Actors, Directors and Genres are optional. When one is absent, its box keeps the
+                ' text from the previous movie.
+                If Not moviInfoXML.Attribute("Actors") Is Nothing Then
+                    txtActors.Text = moviInfoXML.Attribute("Actors").Value.ToString
+                End If
+
+                If Not moviInfoXML.Attribute("Directors") Is Nothing Then
+                    txtDirectors.Text = moviInfoXML.Attribute("Directors").Value.ToString
+                End If
+
+                If Not moviInfoXML.Attribute("Genres") Is Nothing Then
+                    txtGenres.Text = moviInfoXML.Attribute("Genres").Value.ToString
+                End If
+
+            End With
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnRedoWithTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRedoWithTemplate.Click
+        Try
+            Dim sSourcePath As String
+            Dim sTemp As KeyValuePair(Of String, String) = CType(lstMovies.SelectedItem, KeyValuePair(Of String, String))
+            If System.IO.File.Exists(sTemp.Key & "\Movie_Info.xml") Then
+                Dim backdropImage As Bitmap = New Bitmap(sTemp.Key & "\backdrop.jpg")
+                Dim cover As Bitmap = New Bitmap(sTemp.Key & "\cover.jpg")
+
+                ' A missing fan-art file sets its slot to Nothing, so art from the previously
+                ' selected movie is not carried into this sheet.
+                If System.IO.File.Exists(sTemp.Key & "\fanart1.jpg") Then
+                    bmpFanArt1 = New Bitmap(sTemp.Key & "\fanart1.jpg")
+                Else
+                    bmpFanArt1 = Nothing
+                End If
+
+                If System.IO.File.Exists(sTemp.Key & "\fanart2.jpg") Then
+                    bmpFanArt2 = New Bitmap(sTemp.Key & "\fanart2.jpg")
+                Else
+                    bmpFanArt2 = Nothing
+                End If
+
+                If System.IO.File.Exists(sTemp.Key & "\fanart3.jpg") Then
+                    bmpFanArt3 = New Bitmap(sTemp.Key & "\fanart3.jpg")
+                Else
+                    bmpFanArt3 = Nothing
+                End If
+
+                ' The existing sheet image must not be Nothing here, or Dispose raises and no
+                ' sheet is generated.
+                pbExistingSheet.Image.Dispose()
+                pbExistingSheet.Image = Nothing
+
+
+                If My.Settings.AnalyseMKVs = True Then
+                    Dim di As New IO.DirectoryInfo(sTemp.Key)
+
+                    Dim fi As IO.FileInfo = Nothing
+
+                    Dim lstVideoFiles As New List(Of IO.FileInfo)
+                    lstVideoFiles.AddRange(di.GetFiles("*.mkv"))
+                    lstVideoFiles.AddRange(di.GetFiles("*.avi"))
+                    lstVideoFiles.AddRange(di.GetFiles("*.wmv"))
+                    lstVideoFiles.AddRange(di.GetFiles("*.vob"))
+
+                    Dim iSize As Long = 0
+                    For Each fi In lstVideoFiles
+                        ' Keeps the largest video file. The strict comparison keeps the first file
+                        ' found when sizes tie, and the list order is mkv, avi, wmv, then vob.
+                        If fi.Length > iSize Then
+                            sSourcePath = fi.FullName
+                            iSize = fi.Length
+                        End If
+                    Next
+                    If Not sSourcePath = Nothing Then
+                        getVideoInfo(sSourcePath)
+                    End If
+                End If
+
+                ' The sheet is always rebuilt with the starred default template, not the one
+                ' chosen in either combo box. A default must exist, or sTemplate stays Nothing and
+                ' the Replace below raises into the catch.
+                Dim sTemplate As String = (From i As Object In lstTemplates.Items Select CType(i, ListViewItem)).Where(Function(y) Not y.SubItems(1).Text.IndexOf("*") = -1).Select(Function(x) x.SubItems(1).Text).FirstOrDefault
+                sTemplate = sTemplate.Replace("*", "")
+                createdImage = ApplyTemplate(sTemplate, backdropImage, cover)
+
+                pbExistingSheet.Image = createdImage
+                createdImage.Save(sTemp.Key & "\" & My.Settings.MovieSheetName, Imaging.ImageFormat.Jpeg)
+
+                ' DoEvents lets the picture box repaint before the handler returns.
+                Application.DoEvents()
+
+            Else
+                MessageBox.Show("There is no cached information stored on this movie. Press 'ReDo' and generate a new movie sheet. This will create a cache of data for this movie")
+            End If
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnEditMovieInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditMovieInfo.Click
+        ' The toggle state is read from the button caption, so changing these strings breaks the
+        ' toggle.
+        If btnEditMovieInfo.Text = "Edit Movie Info" Then
+            pnlMovieInfo.Visible = True
+            btnEditMovieInfo.Text = "Hide Movie Info"
+            pnlMovieInfo.BringToFront()
+            ' Both sides come from the width, so the box becomes square. For example, 960 wide
+            ' gives 480 by 480.
+            pbExistingSheet.Size = New Size(pbExistingSheet.Size.Width / 2, pbExistingSheet.Size.Width / 2)
+        Else
+            pnlMovieInfo.Visible = False
+            btnEditMovieInfo.Text = "Edit Movie Info"
+            pbExistingSheet.Size = New Size(960, 540)
+        End If
+    End Sub
+
+    Private Sub btnBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
+        Try
+
+            OpenFileDialog1 = New OpenFileDialog
+            OpenFileDialog1.Filter = "XML Files (*.xml)|*.xml;"
+
+
+            'Set up a thread for the folder browser dialog to work in. This is needed as the windows file browser only works in a single threaded apartment.
+            Dim mThread As New System.Threading.Thread(DirectCast(Sub()
+                                                                      ' Disposing the dialog runs CloseThread, which ends
+                                                                      ' this thread so the Join below can return.
+                                                                      AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                                      OpenFileDialog1.ShowDialog()
+                                                                  End Sub, System.Threading.ThreadStart))
+
+            ' The file dialog needs a single threaded apartment. Join then blocks the UI thread
+            ' until the dialog is gone.
+            mThread.SetApartmentState(ApartmentState.STA)
+            mThread.IsBackground = True
+            mThread.Start()
+
+            'Wait for the thread to finish (The CloseThread sub will close this dialogue and abort this thread)
+            mThread.Join()
+            ' FileName stays empty when the dialog is cancelled, so the text box keeps its old
+            ' value.
+            If OpenFileDialog1.FileName <> Nothing Then
+                txtSelectTemplate.Text = OpenFileDialog1.FileName
+            End If
+            OpenFileDialog1.Filter = ""
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+
+    Private Sub mnuFanArt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFanArt1.Click
+        Try
+            If mnuFanArt1.Checked = False Then
+                ' Blue, Red and Green mark the items chosen for fan-art slots 1, 2 and 3. An item
+                ' holds only one colour, so giving it a second slot replaces its first mark.
+                lstBackdrops.SelectedItems(0).BackColor = Color.Blue
+                mnuFanArt1.Checked = True
+                Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                ' The bitmap is copied, so the slot does not share the list item's image.
+                bmpFanArt1 = New Bitmap(kvTemp.Key)
+            Else
+                ' Choosing slot 1 again on the item that already holds it only removes the Blue
+                ' mark.
+                If lstBackdrops.SelectedItems(0).BackColor = Color.Blue Then
+                    mnuFanArt1.Checked = False
+                    lstBackdrops.SelectedItems(0).BackColor = Color.White
+                Else
+                    ' Slot 1 is moving to another item, so the old Blue mark is removed first.
+                    ' This keeps one Blue item at most.
+                    For Each i As ListViewItem In lstBackdrops.Items
+                        If i.BackColor = Color.Blue Then
+                            i.BackColor = Color.White
+                        End If
+                    Next
+                    lstBackdrops.SelectedItems(0).BackColor = Color.Blue
+                    Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                    bmpFanArt1 = New Bitmap(kvTemp.Key)
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
+        Try
+            ' The menu opens only with exactly one backdrop selected, so the fan-art handlers can
+            ' read SelectedItems(0).
+            If lstBackdrops.Items.Count = 0 Then
+                e.Cancel = True
+            Else
+                If lstBackdrops.SelectedItems.Count <> 1 Then
+                    e.Cancel = True
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub mnuFanArt2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFanArt2.Click
+        Try
+            If mnuFanArt2.Checked = False Then
+                lstBackdrops.SelectedItems(0).BackColor = Color.Red
+                mnuFanArt2.Checked = True
+                Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                bmpFanArt2 = New Bitmap(kvTemp.Key)
+            Else
+                If lstBackdrops.SelectedItems(0).BackColor = Color.Red Then
+                    mnuFanArt2.Checked = False
+                    lstBackdrops.SelectedItems(0).BackColor = Color.White
+                Else
+                    For Each i As ListViewItem In lstBackdrops.Items
+                        If i.BackColor = Color.Red Then
+                            i.BackColor = Color.White
+                        End If
+                    Next
+                    lstBackdrops.SelectedItems(0).BackColor = Color.Red
+                    Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                    bmpFanArt2 = New Bitmap(kvTemp.Key)
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub mnuFanArt3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFanArt3.Click
+        Try
+            If mnuFanArt3.Checked = False Then
+                lstBackdrops.SelectedItems(0).BackColor = Color.Green
+                mnuFanArt3.Checked = True
+                Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                bmpFanArt3 = New Bitmap(kvTemp.Key)
+            Else
+                If lstBackdrops.SelectedItems(0).BackColor = Color.Green Then
+                    mnuFanArt3.Checked = False
+                    lstBackdrops.SelectedItems(0).BackColor = Color.White
+                Else
+                    For Each i As ListViewItem In lstBackdrops.Items
+                        If i.BackColor = Color.Green Then
+                            i.BackColor = Color.White
+                        End If
+                    Next
+                    lstBackdrops.SelectedItems(0).BackColor = Color.Green
+                    Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                    bmpFanArt3 = New Bitmap(kvTemp.Key)
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnClearFanArt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearFanArt.Click
+        clearFanArt()
+        For Each i As ListViewItem In lstBackdrops.Items
+            i.BackColor = Color.White
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' This runs whenever the box gains focus, so tabbing into it also opens the picker.
+    ''' </summary>
+    Private Sub txtDVDIcon_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDVDIcon.Enter
+        OpenFileDialog1 = New OpenFileDialog
+        OpenFileDialog1.Filter = "JPG Files (*.jpg)|*.jpg;"
+        Dim mThread As New System.Threading.Thread(DirectCast(Sub()
+                                                                  AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                                  OpenFileDialog1.ShowDialog()
+                                                              End Sub, System.Threading.ThreadStart))
+
+        mThread.SetApartmentState(ApartmentState.STA)
+        mThread.IsBackground = True
+        mThread.Start()
+
+        'Wait for the thread to finish (The CloseThread sub will close this dialogue and abort this thread)
+        mThread.Join()
+        If OpenFileDialog1.FileName <> Nothing Then
+            txtDVDIcon.Text = OpenFileDialog1.FileName
+            My.Settings.DVDPath = txtDVDIcon.Text
+        End If
+    End Sub
+
+    Private Sub txtXvidIcon_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtXvidIcon.Enter
+        'Browse for Xvid image
+        OpenFileDialog1 = New OpenFileDialog
+        ' No filter is set here, so any file type can be chosen.
+        Dim mThread As New System.Threading.Thread(DirectCast(Sub()
+                                                                  AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                                  OpenFileDialog1.ShowDialog()
+                                                              End Sub, System.Threading.ThreadStart))
+
+        mThread.SetApartmentState(ApartmentState.STA)
+        mThread.IsBackground = True
+        mThread.Start()
+
+        'Wait for the thread to finish (The CloseThread sub will close this dialogue and abort this thread)
+        mThread.Join()
+        If OpenFileDialog1.FileName <> Nothing Then
+            txtXvidIcon.Text = OpenFileDialog1.FileName
+            My.Settings.XvidPath = txtXvidIcon.Text
+        End If
+    End Sub
+
+    Private Sub txtDivxIcon_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDivxIcon.Enter
+        'Browse for Divx image
+        OpenFileDialog1 = New OpenFileDialog
+        Dim mThread As New System.Threading.Thread(DirectCast(Sub()
+                                                                  AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                                  OpenFileDialog1.ShowDialog()
+                                                              End Sub, System.Threading.ThreadStart))
+
+        mThread.SetApartmentState(ApartmentState.STA)
+        mThread.IsBackground = True
+        mThread.Start()
+
+        'Wait for the thread to finish (The CloseThread sub will close this dialogue and abort this thread)
+        mThread.Join()
+        If OpenFileDialog1.FileName <> Nothing Then
+            txtDivxIcon.Text = OpenFileDialog1.FileName
+            My.Settings.DvixPath = txtDivxIcon.Text
+        End If
+    End Sub
+
+    Private Sub TabControl1_TabIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Leaving the first tab hides the info panel and restores the full 960 by 540 sheet view.
+        If Not TabControl1.SelectedIndex = 0 Then
+            pnlMovieInfo.Visible = False
+            btnEditMovieInfo.Text = "Edit Movie Info"
+            pbExistingSheet.Size = New Size(960, 540)
+            btnEditInfo.Text = "Edit Movie Info"
+        End If
+    End Sub
+
+
+End Class
