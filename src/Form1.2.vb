@@ -23,7 +23,7 @@ Partial Public Class Form1
             pbExistingSheet.Size = New Size(960, 540)
             pbExistingSheet.Visible = False
 
-            If Environment.GetCommandLineArgs.Length > 1 Then
+            If Environment.GetCommandLineArgs.Length = 3 Then
                 Dim commandLineArgs As String() = Environment.GetCommandLineArgs()
                 Dim sMovieName As String = commandLineArgs(1)
                 Dim sFolder As String = commandLineArgs(2)
@@ -407,4 +407,56 @@ Partial Public Class Form1
             MessageBox.Show(ex.Message)
         End Try
     End Function
+
+    Private Sub generateSilent(ByVal sFolder As String, ByVal sMovieName As String)
+        Dim iMovieID As Integer = searchForMovie(sMovieName)
+        If Not iMovieID = 0 Then
+            getMovieInfo(iMovieID)
+            createdImage.Save(Path.Combine(sFolder, My.Settings.MovieSheetName), Imaging.ImageFormat.Jpeg)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Lists the movie folders of sFolder as KeyValuePair(folder path, folder name); with
+    ''' bUnprocessedOnly, a folder that already holds the sheet is left out.
+    ''' </summary>
+    Private Function fillMovieList(ByVal lst As ListBox, ByVal sFolder As String, ByVal bUnprocessedOnly As Boolean) As String()
+        Dim direcs As String() = Directory.GetDirectories(sFolder)
+        Array.Sort(direcs)
+        lst.Items.Clear()
+        lst.DisplayMember = "Value"
+        For Each sDirec As String In direcs
+            If Not (bUnprocessedOnly AndAlso File.Exists(Path.Combine(sDirec, My.Settings.MovieSheetName))) Then
+                lst.Items.Add(New KeyValuePair(Of String, String)(sDirec, Path.GetFileName(sDirec)))
+            End If
+        Next
+        Return direcs
+    End Function
+
+    Private Sub populateMovieList()
+        direcList = fillMovieList(lstMovies, txtManualFolderSelection.Text, chkUnprocessedOnlyManual.Checked)
+    End Sub
+
+    Private Sub populateMovieListBatch()
+        direcListBatch = fillMovieList(lstMoviesBatch, txtBatchProcess.Text, chkUnprocessedOnly.Checked)
+    End Sub
+
+    Private Sub searchIMDB(ByVal sText As String, ByVal iType As Integer)
+        imdbMgr = New IMDBDLL.IMDbManager(Me, formFunctionCaller, formErrorCaller, formProgressCaller)
+        [error] = False
+        ' Type 0 is a movie name, stripped as searchForMovie does; type 1 an IMDB ID.
+        If iType = 0 AndAlso stripMovieName(sText) <> "" Then
+            sText = stripMovieName(sText)
+        End If
+        imdbMgr.IMDbSearch(sText)
+    End Sub
+
+    Private Sub searchIMDBBatch(ByVal sText As String, ByVal iType As Integer)
+        imdbBatchMgr = New IMDBDLL.IMDbManager(Me, formBatchFunctionCaller, formBatchErrorCaller, formBatchProgressCaller)
+        [error] = False
+        If iType = 0 AndAlso stripMovieName(sText) <> "" Then
+            sText = stripMovieName(sText)
+        End If
+        imdbBatchMgr.IMDbSearch(sText)
+    End Sub
 End Class

@@ -11,14 +11,9 @@ Imports IMDBDLL
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Const API_KEY As String = "YOUR_TMDB_API_KEY"
-
     'multiple fanart members
 
-    ''' <summary>
-    ''' The id is a Short, so only ids up to 32767 can be requested.
-    ''' </summary>
-    Private Function getMovieInfo(ByVal id As Short)
+    Private Function getMovieInfo(ByVal id As Integer)
         Try
             Dim request As System.Net.HttpWebRequest
             ' The settings URL takes the API key as {0} and the id as {1}.
@@ -362,5 +357,225 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub LogManual(ByVal sMsg As String)
+        Try
+            txtManualLog.AppendText(sMsg + Chr(13) + Chr(10))
+            Application.DoEvents()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
 
+    ''' <summary>
+    ''' Downloads every original image of one type from currentDoc, each on a pool thread that sets
+    ''' its own event; the events are waited on one by one, since WaitAll throws on this STA thread.
+    ''' </summary>
+    Private Function downloadImages(ByVal sType As String, ByRef events As Threading.ManualResetEvent()) As List(Of KeyValuePair(Of Bitmap, String))
+        Dim urls As New List(Of String)
+        If Not currentDoc Is Nothing Then
+            urls = (From jel In currentDoc.Elements("OpenSearchDescription").Elements("movies").Elements("movie").Elements("images").Elements("image")
+                    Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = sType
+                    Select jel.Attribute("url").Value).ToList()
+        End If
+        Dim images(urls.Count - 1) As Bitmap
+        Dim waits(urls.Count - 1) As Threading.ManualResetEvent
+        For i As Integer = 0 To urls.Count - 1
+            Dim iIndex As Integer = i
+            waits(i) = New Threading.ManualResetEvent(False)
+            Threading.ThreadPool.QueueUserWorkItem(Sub()
+                                             Try
+                                                 images(iIndex) = downloadImage(urls(iIndex))
+                                             Catch
+                                             Finally
+                                                 waits(iIndex).Set()
+                                             End Try
+                                         End Sub)
+        Next
+        events = waits
+        Dim result As New List(Of KeyValuePair(Of Bitmap, String))
+        For i As Integer = 0 To urls.Count - 1
+            waits(i).WaitOne()
+            If Not images(i) Is Nothing Then
+                result.Add(New KeyValuePair(Of Bitmap, String)(images(i), urls(i)))
+            End If
+        Next
+        Return result
+    End Function
+
+    Private Function downloadImage(ByVal sUrl As String) As Bitmap
+        Using response As System.Net.WebResponse = System.Net.WebRequest.Create(sUrl).GetResponse()
+            Return New Bitmap(response.GetResponseStream)
+        End Using
+    End Function
+
+    Private Sub addBackdrop(ByVal kvBackdrop As KeyValuePair(Of Bitmap, String))
+        aryBackdrops.Add(kvBackdrop)
+        Dim item As New ListViewItem(Path.GetFileName(kvBackdrop.Value))
+        item.Tag = kvBackdrop
+        lstBackdrops.Items.Add(item)
+    End Sub
+
+    ''' <summary>Movie.getInfo for a TheMovieDB id into currentDoc, and its backdrops listed.</summary>
+    Private Sub populateBackdrops(ByVal id As Integer)
+        Try
+            Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, id.ToString))
+            Dim xReader As New System.Xml.XmlTextReader(request.GetResponse().GetResponseStream)
+            xReader.XmlResolver = Nothing
+            currentDoc = XDocument.Load(xReader)
+            LogManual("Getting Backdrops")
+            lstBackdrops.Items.Clear()
+            aryBackdrops.Clear()
+            For Each kvBackdrop In downloadImages("backdrop", resetEvents)
+                addBackdrop(kvBackdrop)
+            Next
+            If lstBackdrops.Items.Count > 0 Then
+                lstBackdrops.Items(0).Selected = True
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Movie.imdbLookup to the TheMovieDB id, then its backdrops; where TheMovieDB has no such
+    ''' movie, the default backdrop of the settings.
+    ''' </summary>
+    Private Sub populateBackdropsIMDB(ByVal sImdbId As String)
+        Try
+            Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, sImdbId))
+            Dim xReader As New System.Xml.XmlTextReader(request.GetResponse().GetResponseStream)
+            xReader.XmlResolver = Nothing
+            Dim e1 As XElement = XDocument.Load(xReader).Elements("OpenSearchDescription").Elements("movies").Elements("movie").ElementAt(0)
+            If CStr(e1).IndexOf("Nothing found") = -1 Then
+                populateBackdrops(CInt(e1.Element("id").Value))
+            Else
+                currentDoc = Nothing
+                lstBackdrops.Items.Clear()
+                aryBackdrops.Clear()
+                If My.Settings.DefaultBackdrop <> Nothing Then
+                    LogManual("No Backdrops available from theMovieDB.org. Using Default.")
+                    addBackdrop(New KeyValuePair(Of Bitmap, String)(New Bitmap(My.Settings.DefaultBackdrop), My.Settings.DefaultBackdrop))
+                    lstBackdrops.Items(0).Selected = True
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>The posters of currentDoc; where TheMovieDB has none, the IMDb cover.</summary>
+    Private Sub populatePosters()
+        Try
+            LogManual("Getting Posters")
+            aryPosters = downloadImages("poster", resetEventsPoster)
+            If aryPosters.Count = 0 AndAlso Not currentTitle Is Nothing AndAlso currentTitle.CoverURL <> Nothing Then
+                aryPosters.Add(New KeyValuePair(Of Bitmap, String)(downloadImage(currentTitle.CoverURL), currentTitle.CoverURL))
+            End If
+            lstPoster.DataSource = Nothing
+            lstPoster.DataSource = aryPosters
+            lstPoster.DisplayMember = "Value"
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fills the movie-info boxes from the lookup that just ran: IMDb's currentTitle when it is the
+    ''' movie of currentDoc or there is no currentDoc, else TheMovieDB's currentDoc.
+    ''' </summary>
+    Private Sub populateMovieInfo()
+        For Each txt As TextBox In {txtTitle, txtYear, txtSummary, txtRunTime, txtRating, txtGenres, txtActors, txtDirectors}
+            txt.Text = ""
+        Next
+        Dim e1 As XElement = Nothing
+        If Not currentDoc Is Nothing Then
+            e1 = currentDoc.Elements("OpenSearchDescription").Elements("movies").Elements("movie").FirstOrDefault
+        End If
+        If Not currentTitle Is Nothing AndAlso (e1 Is Nothing OrElse e1.Element("imdb_id").Value = currentTitle.ID) Then
+            txtTitle.Text = currentTitle.Title
+            txtYear.Text = currentTitle.Year
+            txtSummary.Text = currentTitle.Plot
+            txtRunTime.Text = currentTitle.Runtime
+            txtRating.Text = currentTitle.Rating
+            txtGenres.Text = String.Join(", ", currentTitle.Genres)
+            txtActors.Text = String.Join(", ", currentTitle.Actors.Select(Function(a) a.Name))
+            txtDirectors.Text = String.Join(", ", currentTitle.Directors.Select(Function(d) d.Name))
+        ElseIf Not e1 Is Nothing Then
+            txtTitle.Text = e1.Element("name").Value
+            txtYear.Text = Strings.Left(e1.Element("released").Value, 4)
+            txtSummary.Text = e1.Element("overview").Value
+            txtRunTime.Text = e1.Element("runtime").Value
+            txtRating.Text = e1.Element("rating").Value
+            txtGenres.Text = String.Join(", ", From jel In e1.Elements("categories").Elements("category") Select jel.Attribute("name").Value)
+            txtActors.Text = String.Join(", ", From jel In e1.Elements("cast").Elements("person") Where jel.Attribute("job").Value = "Actor" Select jel.Attribute("name").Value)
+            txtDirectors.Text = String.Join(", ", From jel In e1.Elements("cast").Elements("person") Where jel.Attribute("job").Value = "Director" Select jel.Attribute("name").Value)
+        End If
+    End Sub
+
+    <DllImport("MediaInfo.dll")>
+    Private Shared Function MediaInfoA_New() As IntPtr
+    End Function
+    <DllImport("MediaInfo.dll")>
+    Private Shared Function MediaInfoA_Open(ByVal handle As IntPtr, ByVal fileName As String) As IntPtr
+    End Function
+    <DllImport("MediaInfo.dll")>
+    Private Shared Function MediaInfoA_Get(ByVal handle As IntPtr, ByVal streamKind As IntPtr, ByVal streamNumber As IntPtr, ByVal parameter As String, ByVal kindOfInfo As IntPtr, ByVal kindOfSearch As IntPtr) As IntPtr
+    End Function
+    <DllImport("MediaInfo.dll")>
+    Private Shared Sub MediaInfoA_Close(ByVal handle As IntPtr)
+    End Sub
+    <DllImport("MediaInfo.dll")>
+    Private Shared Sub MediaInfoA_Delete(ByVal handle As IntPtr)
+    End Sub
+
+    ''' <summary>The icon file chosen on the Settings tab, or Nothing where none is set.</summary>
+    Private Function loadIcon(ByVal sIconPath As String) As Bitmap
+        If sIconPath <> Nothing AndAlso File.Exists(sIconPath) Then
+            Return New Bitmap(sIconPath)
+        End If
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Sets the video badge (DVD for an .iso or .vob, else 1080p or 720p by height, else Xvid or
+    ''' DivX by codec) and the audio badge (DTS or Dolby Digital) of a video file, read with
+    ''' MediaInfo. A format with no badge, or whose icon is not set, leaves Nothing.
+    ''' </summary>
+    Private Sub getVideoInfo(ByVal sFile As String)
+        bmpVideoResolution = Nothing
+        bmpAudioFormat = Nothing
+        Try
+            Dim sExt As String = Path.GetExtension(sFile).ToLower
+            If sExt = ".iso" Or sExt = ".vob" Then
+                bmpVideoResolution = loadIcon(My.Settings.DVDPath)
+                Exit Sub
+            End If
+            Dim handle As IntPtr = MediaInfoA_New()
+            MediaInfoA_Open(handle, sFile)
+            Dim getInfo = Function(iKind As Integer, sParameter As String) Marshal.PtrToStringAnsi(MediaInfoA_Get(handle, New IntPtr(iKind), IntPtr.Zero, sParameter, New IntPtr(1), IntPtr.Zero))
+            ' Stream kind 1 is video, 2 is audio.
+            Dim iHeight As Integer = Val(getInfo(1, "Height"))
+            Dim sCodec As String = getInfo(1, "CodecID").ToUpper
+            Dim sAudio As String = getInfo(2, "Format")
+            MediaInfoA_Close(handle)
+            MediaInfoA_Delete(handle)
+
+            If iHeight >= 1080 Then
+                bmpVideoResolution = loadIcon(My.Settings.p1080)
+            ElseIf iHeight >= 720 Then
+                bmpVideoResolution = loadIcon(My.Settings.p720)
+            ElseIf sCodec.Contains("XVID") Then
+                bmpVideoResolution = loadIcon(My.Settings.XvidPath)
+            ElseIf sCodec.Contains("DIV") Or sCodec.Contains("DX50") Then
+                bmpVideoResolution = loadIcon(My.Settings.DvixPath)
+            End If
+            If sAudio = "DTS" Then
+                bmpAudioFormat = loadIcon(My.Settings.DTSPath)
+            ElseIf sAudio = "AC-3" Then
+                bmpAudioFormat = loadIcon(My.Settings.DolbyPath)
+            End If
+        Catch ex As Exception
+            Log(ex.Message)
+        End Try
+    End Sub
 End Class

@@ -81,16 +81,20 @@ Partial Public Class Form1
     End Sub
 
     Private Sub btnRedo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRedo.Click
-        Try
-            Dim kvpCurrent As KeyValuePair(Of String, String) = lstMovies.SelectedItem
+        Dim kvpCurrent As KeyValuePair(Of String, String) = lstMovies.SelectedItem
+        lookupMovie(kvpCurrent.Value)
+    End Sub
 
+    ''' <summary>Looks a movie up by name from the primary source; ReDo, a selected movie and Go use it.</summary>
+    Private Sub lookupMovie(ByVal sMovieName As String)
+        Try
             pnlApplyTemplate.Visible = False
             pbExistingSheet.Visible = False
             pnlCreateSheet.Visible = True
             btnRedo.Visible = False
 
-            ' The old sheet's bitmap is released before its reference is dropped.
-            pbExistingSheet.Image.Dispose()
+            ' The old sheet's bitmap, if one is shown, is released before its reference is dropped.
+            If Not pbExistingSheet.Image Is Nothing Then pbExistingSheet.Image.Dispose()
             pbExistingSheet.Image = Nothing
             bNotFoundOnIMDB = False
             bNotFoundOnMovieDB = False
@@ -113,7 +117,7 @@ Partial Public Class Form1
 
             If My.Settings.PrimarySource = "MovieDB" Then
                 Dim iMovieID As Integer
-                iMovieID = searchForMovie(kvpCurrent.Value)
+                iMovieID = searchForMovie(sMovieName)
 
 
                 ' An ID of 0 means the search found no film.
@@ -130,7 +134,7 @@ Partial Public Class Form1
             Else
 
                 'Lets Grab all the info
-                searchIMDB(kvpCurrent.Value, 0)
+                searchIMDB(sMovieName, 0)
 
             End If
 
@@ -170,7 +174,7 @@ Partial Public Class Form1
             Dim iDpi As Integer = CInt(output.Attributes("Dpi")(0).Value)
             ' For example, "C:\T\Template.xml" becomes "C:\T". This only works when the file is
             ' named exactly Template.xml, since Replace is case-sensitive.
-            Dim sFilePath As String = sPath.Replace("\Template.xml", "")
+            Dim sFilePath As String = sPath.Replace(Path.DirectorySeparatorChar & "Template.xml", "")
 
             bmpApplyTemplate.SetResolution(iDpi, iDpi)
 
@@ -525,7 +529,7 @@ Partial Public Class Form1
             Dim sPath As String = txtSelectTemplate.Text
             Dim sTemplatename As String = ""
 
-            Dim sTemplatePath() As String = sPath.Split("\")
+            Dim sTemplatePath() As String = sPath.Split(Path.DirectorySeparatorChar)
 
             ' The template's name is its folder: "C:\Templates\Dark\Template.xml" gives "Dark". A
             ' path with no folder throws, and the error is shown below.
@@ -559,4 +563,184 @@ Partial Public Class Form1
 
 #End Region
 
+    Private Sub btnGenerate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGenerate.Click
+        Try
+            Dim kvpCurrent As KeyValuePair(Of String, String) = lstMovies.SelectedItem
+            Dim kvBackdrop As KeyValuePair(Of Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+            Dim kvPoster As KeyValuePair(Of Bitmap, String) = lstPoster.SelectedItem
+            Cursor.Current = Cursors.WaitCursor
+
+            If My.Settings.AnalyseMKVs = True Then
+                ' The largest video file of the movie's folder.
+                Dim fiVideo As FileInfo = (From fi In New DirectoryInfo(kvpCurrent.Key).GetFiles()
+                                           Where {".mkv", ".avi", ".iso", ".vob"}.Contains(fi.Extension.ToLower)
+                                           Order By fi.Length Descending).FirstOrDefault
+                If Not fiVideo Is Nothing Then
+                    getVideoInfo(fiVideo.FullName)
+                End If
+            End If
+
+            If chkUseOriginal.Checked Then
+                generateImage(kvPoster.Key, kvBackdrop.Key, txtTitle.Text, txtSummary.Text, txtRunTime.Text, txtRating.Text)
+            Else
+                createdImage = ApplyTemplate(CType(cboTemplates.SelectedItem, ListViewItem).SubItems(1).Text.Replace("*", ""), kvBackdrop.Key, kvPoster.Key)
+                createdCover = kvPoster.Key
+            End If
+            PictureBox1.Image = createdImage
+            TabControl1.SelectedTab = TabPage2
+            saveSheet(kvpCurrent.Key, kvBackdrop.Key)
+            LogManual("Movie sheet saved.")
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Saves createdImage into the movie's folder; with "Cache Download Data?" also the data that
+    ''' LoadXML and btnRedoWithTemplate read back, and with "Export Cover Image?" the cover.
+    ''' </summary>
+    Private Sub saveSheet(ByVal sFolder As String, ByVal bmpBackdrop As Bitmap)
+        createdImage.Save(Path.Combine(sFolder, My.Settings.MovieSheetName), Imaging.ImageFormat.Jpeg)
+        If chkUseCache.Checked Then
+            Dim xMovie As New XElement("Movie", New XAttribute("Title", txtTitle.Text), New XAttribute("Year", txtYear.Text),
+                                       New XAttribute("Plot", txtSummary.Text), New XAttribute("Runtime", txtRunTime.Text),
+                                       New XAttribute("Rating", txtRating.Text), New XAttribute("Actors", txtActors.Text),
+                                       New XAttribute("Directors", txtDirectors.Text), New XAttribute("Genres", txtGenres.Text))
+            xMovie.Save(Path.Combine(sFolder, "Movie_Info.xml"))
+            bmpBackdrop.Save(Path.Combine(sFolder, "backdrop.jpg"), Imaging.ImageFormat.Jpeg)
+            createdCover.Save(Path.Combine(sFolder, "cover.jpg"), Imaging.ImageFormat.Jpeg)
+            Dim fanArt As Bitmap() = {bmpFanArt1, bmpFanArt2, bmpFanArt3}
+            For i As Integer = 0 To 2
+                If Not fanArt(i) Is Nothing Then
+                    fanArt(i).Save(Path.Combine(sFolder, "fanart" & (i + 1) & ".jpg"), Imaging.ImageFormat.Jpeg)
+                End If
+            Next
+        End If
+        If chkExportCoverImage.Checked Then
+            Using bmpExport As New Bitmap(createdCover, My.Settings.CoverWidth, My.Settings.CoverHeight)
+                bmpExport.Save(Path.Combine(sFolder, My.Settings.CoverName), Imaging.ImageFormat.Jpeg)
+            End Using
+        End If
+    End Sub
+
+    Private Sub btnProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProcess.Click
+        Try
+            Dim iMovie As Integer = 0
+            For Each kvpMovie As KeyValuePair(Of String, String) In lstMoviesBatch.Items
+                iMovie += 1
+                lblStatus.Text = "Processing " & iMovie & " of " & lstMoviesBatch.Items.Count
+                currentBatchDirec = kvpMovie.Key
+                sCurrentBatchMovie = kvpMovie.Value
+                Log("Processing " & sCurrentBatchMovie)
+                ' getMovieInfoIMDB appends to these three boxes.
+                txtActors.Text = ""
+                txtGenres.Text = ""
+                txtDirectors.Text = ""
+                bNotFoundOnIMDB = False
+                bNotFoundOnMovieDB = False
+                createdImage = Nothing
+
+                If My.Settings.PrimarySource = "IMDB" Then
+                    searchIMDBBatch(sCurrentBatchMovie, 0)
+                Else
+                    Dim sMovieId As String = searchForMovieIMDBId(sCurrentBatchMovie)
+                    If sMovieId <> "0" Then
+                        searchIMDBBatch(sMovieId, 1)
+                    Else
+                        Dim iMovieID As Integer = searchForMovie(sCurrentBatchMovie)
+                        If Not iMovieID = 0 Then
+                            getMovieInfo(iMovieID)
+                        End If
+                    End If
+                End If
+
+                If createdImage Is Nothing Then
+                    Log("No movie sheet made for " & sCurrentBatchMovie)
+                Else
+                    saveSheet(currentBatchDirec, bmpBatchBackdrop)
+                    pbGeneratedImage.Image = createdImage
+                    Log("Movie sheet saved for " & sCurrentBatchMovie)
+                End If
+            Next
+            lblStatus.Text = "Done: " & iMovie & " movies"
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnSaveSetting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveSetting.Click
+        Try
+            My.Settings.IncludeCover = chkIncludeCover.Checked
+            My.Settings.IncludeRating = chkIncludeRating.Checked
+            My.Settings.IncludeRuntime = chkIncludeRuntime.Checked
+            My.Settings.IncludeSummary = chkIncludeSummary.Checked
+            My.Settings.IncludeTitle = chkIncludeTitle.Checked
+            My.Settings.MovieSheetName = txtMovieSheetName.Text
+            My.Settings.CoverName = txtCoverName.Text
+            My.Settings.CoverHeight = CInt(txtCoverHeight.Text)
+            My.Settings.CoverWidth = CInt(txtCoverWidth.Text)
+            My.Settings.DefaultBackdrop = txtDefaultBackdrop.Text
+            My.Settings.PrimarySource = If(optIMDB.Checked, "IMDB", "MovieDB")
+            My.Settings.AnalyseMKVs = optEnabled.Checked
+            My.Settings.p1080 = txt1080.Text
+            My.Settings.p720 = txt720.Text
+            My.Settings.DolbyPath = txtDolbyDigital.Text
+            My.Settings.DTSPath = txtDTS.Text
+            My.Settings.DVDPath = txtDVDIcon.Text
+            My.Settings.XvidPath = txtXvidIcon.Text
+            My.Settings.DvixPath = txtDivxIcon.Text
+            My.Settings.UseOriginal = chkUseOriginal.Checked
+            My.Settings.UseCache = chkUseCache.Checked
+            My.Settings.ExportCover = chkExportCoverImage.Checked
+            My.Settings.Save()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>Shows OpenFileDialog1 on an STA thread, as the icon pickers do; "" when cancelled.</summary>
+    Private Function pickImageFile() As String
+        OpenFileDialog1 = New OpenFileDialog()
+        Dim th As New Thread(AddressOf OpenFileDialog1.ShowDialog)
+        th.SetApartmentState(ApartmentState.STA)
+        th.IsBackground = True
+        th.Start()
+        th.Join()
+        Return OpenFileDialog1.FileName
+    End Function
+
+    Private Sub txtDefaultBackdrop_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDefaultBackdrop.Enter
+        Dim sFile As String = pickImageFile()
+        If sFile <> Nothing Then
+            txtDefaultBackdrop.Text = sFile
+            My.Settings.DefaultBackdrop = sFile
+        End If
+    End Sub
+
+    Private Sub btnSpecifyBackdrop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSpecifyBackdrop.Click
+        Try
+            Dim sFile As String = pickImageFile()
+            If sFile <> Nothing Then
+                addBackdrop(New KeyValuePair(Of Bitmap, String)(New Bitmap(sFile), sFile))
+                lstBackdrops.Items(lstBackdrops.Items.Count - 1).Selected = True
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnSpecifyPoster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSpecifyPoster.Click
+        Try
+            Dim sFile As String = pickImageFile()
+            If sFile <> Nothing Then
+                aryPosters.Add(New KeyValuePair(Of Bitmap, String)(New Bitmap(sFile), sFile))
+                lstPoster.DataSource = Nothing
+                lstPoster.DataSource = aryPosters
+                lstPoster.DisplayMember = "Value"
+                lstPoster.SelectedIndex = aryPosters.Count - 1
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
 End Class

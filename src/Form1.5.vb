@@ -17,27 +17,27 @@ Partial Public Class Form1
         Try
             ' The sample movie folder sits beside the executable. A preview is only drawn when its
             ' Movie_Info.xml exists, and backdrop.jpg and cover.jpg must also be there.
-            Dim sTestSource As New KeyValuePair(Of String, String)(Path.GetDirectoryName(Application.ExecutablePath) & "\Sample\", "")
+            Dim sTestSource As New KeyValuePair(Of String, String)(Path.GetDirectoryName(Application.ExecutablePath) & Path.DirectorySeparatorChar & "Sample", "")
 
-            If System.IO.File.Exists(sTestSource.Key & "\Movie_Info.xml") Then
-                LoadXML(sTestSource.Key & "\Movie_Info.xml")
-                Dim backdropImage As Bitmap = New Bitmap(sTestSource.Key & "\backdrop.jpg")
-                Dim cover As Bitmap = New Bitmap(sTestSource.Key & "\cover.jpg")
+            If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "Movie_Info.xml") Then
+                LoadXML(sTestSource.Key & Path.DirectorySeparatorChar & "Movie_Info.xml")
+                Dim backdropImage As Bitmap = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "backdrop.jpg")
+                Dim cover As Bitmap = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "cover.jpg")
 
-                If System.IO.File.Exists(sTestSource.Key & "\fanart1.jpg") Then
-                    bmpFanArt1 = New Bitmap(sTestSource.Key & "\fanart1.jpg")
+                If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "fanart1.jpg") Then
+                    bmpFanArt1 = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "fanart1.jpg")
                 Else
                     bmpFanArt1 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTestSource.Key & "\fanart2.jpg") Then
-                    bmpFanArt2 = New Bitmap(sTestSource.Key & "\fanart2.jpg")
+                If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "fanart2.jpg") Then
+                    bmpFanArt2 = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "fanart2.jpg")
                 Else
                     bmpFanArt2 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTestSource.Key & "\fanart3.jpg") Then
-                    bmpFanArt3 = New Bitmap(sTestSource.Key & "\fanart3.jpg")
+                If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "fanart3.jpg") Then
+                    bmpFanArt3 = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "fanart3.jpg")
                 Else
                     bmpFanArt3 = Nothing
                 End If
@@ -120,7 +120,7 @@ Partial Public Class Form1
             For Each s As String In sLists
                 If Not s = Nothing Then
                     Dim sDisplayText As String = ""
-                    Dim sTemp() As String = s.Split("\")
+                    Dim sTemp() As String = s.Split(Path.DirectorySeparatorChar)
                     ' The display name is the folder that holds the template file. For example,
                     ' "C:\T\Blue\Template.xml" splits into four parts and shows "Blue". A path
                     ' with no backslash makes the index -1 and is reported by the catch.
@@ -227,26 +227,26 @@ Partial Public Class Form1
         Try
             Dim sSourcePath As String
             Dim sTemp As KeyValuePair(Of String, String) = CType(lstMovies.SelectedItem, KeyValuePair(Of String, String))
-            If System.IO.File.Exists(sTemp.Key & "\Movie_Info.xml") Then
-                Dim backdropImage As Bitmap = New Bitmap(sTemp.Key & "\backdrop.jpg")
-                Dim cover As Bitmap = New Bitmap(sTemp.Key & "\cover.jpg")
+            If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "Movie_Info.xml") Then
+                Dim backdropImage As Bitmap = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "backdrop.jpg")
+                Dim cover As Bitmap = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "cover.jpg")
 
                 ' A missing fan-art file sets its slot to Nothing, so art from the previously
                 ' selected movie is not carried into this sheet.
-                If System.IO.File.Exists(sTemp.Key & "\fanart1.jpg") Then
-                    bmpFanArt1 = New Bitmap(sTemp.Key & "\fanart1.jpg")
+                If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "fanart1.jpg") Then
+                    bmpFanArt1 = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "fanart1.jpg")
                 Else
                     bmpFanArt1 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTemp.Key & "\fanart2.jpg") Then
-                    bmpFanArt2 = New Bitmap(sTemp.Key & "\fanart2.jpg")
+                If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "fanart2.jpg") Then
+                    bmpFanArt2 = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "fanart2.jpg")
                 Else
                     bmpFanArt2 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTemp.Key & "\fanart3.jpg") Then
-                    bmpFanArt3 = New Bitmap(sTemp.Key & "\fanart3.jpg")
+                If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "fanart3.jpg") Then
+                    bmpFanArt3 = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "fanart3.jpg")
                 Else
                     bmpFanArt3 = Nothing
                 End If
@@ -282,15 +282,14 @@ Partial Public Class Form1
                     End If
                 End If
 
-                ' The sheet is always rebuilt with the starred default template, not the one
-                ' chosen in either combo box. A default must exist, or sTemplate stays Nothing and
-                ' the Replace below raises into the catch.
-                Dim sTemplate As String = (From i As Object In lstTemplates.Items Select CType(i, ListViewItem)).Where(Function(y) Not y.SubItems(1).Text.IndexOf("*") = -1).Select(Function(x) x.SubItems(1).Text).FirstOrDefault
+                ' The sheet is rebuilt with the template chosen beside "Apply New Template:"; the
+                ' star of the default template is dropped from its path.
+                Dim sTemplate As String = CType(cboApplyNewTemplate.SelectedItem, ListViewItem).SubItems(1).Text
                 sTemplate = sTemplate.Replace("*", "")
                 createdImage = ApplyTemplate(sTemplate, backdropImage, cover)
 
                 pbExistingSheet.Image = createdImage
-                createdImage.Save(sTemp.Key & "\" & My.Settings.MovieSheetName, Imaging.ImageFormat.Jpeg)
+                createdImage.Save(sTemp.Key & Path.DirectorySeparatorChar & My.Settings.MovieSheetName, Imaging.ImageFormat.Jpeg)
 
                 ' DoEvents lets the picture box repaint before the handler returns.
                 Application.DoEvents()
@@ -311,9 +310,9 @@ Partial Public Class Form1
             pnlMovieInfo.Visible = True
             btnEditMovieInfo.Text = "Hide Movie Info"
             pnlMovieInfo.BringToFront()
-            ' Both sides come from the width, so the box becomes square. For example, 960 wide
-            ' gives 480 by 480.
-            pbExistingSheet.Size = New Size(pbExistingSheet.Size.Width / 2, pbExistingSheet.Size.Width / 2)
+            ' Half the width and half the height keep the sheet's 16:9 shape: 960 by 540 gives 480
+            ' by 270.
+            pbExistingSheet.Size = New Size(pbExistingSheet.Size.Width / 2, pbExistingSheet.Size.Height / 2)
         Else
             pnlMovieInfo.Visible = False
             btnEditMovieInfo.Text = "Edit Movie Info"
@@ -532,7 +531,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub TabControl1_TabIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TabControl1_TabIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         ' Leaving the first tab hides the info panel and restores the full 960 by 540 sheet view.
         If Not TabControl1.SelectedIndex = 0 Then
             pnlMovieInfo.Visible = False
@@ -542,5 +541,161 @@ Partial Public Class Form1
         End If
     End Sub
 
+    Private Sub clearFanArt()
+        bmpFanArt1 = Nothing
+        bmpFanArt2 = Nothing
+        bmpFanArt3 = Nothing
+        mnuFanArt1.Checked = False
+        mnuFanArt2.Checked = False
+        mnuFanArt3.Checked = False
+    End Sub
 
+    ''' <summary>
+    ''' Hooked to a picker dialog's Disposed event: ends the background STA thread that showed the
+    ''' dialog, so the UI thread's Join returns. The UI thread itself is never ended.
+    ''' </summary>
+    Private Sub CloseThread(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Thread.CurrentThread.IsBackground Then
+            Thread.CurrentThread.Abort()
+        End If
+    End Sub
+
+    Private Sub txtManualFolderSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtManualFolderSelection.Click
+        Try
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
+                txtManualFolderSelection.Text = FolderBrowserDialog1.SelectedPath
+                My.Settings.DefaultFolder = FolderBrowserDialog1.SelectedPath
+                My.Settings.Save()
+                FileSystemWatcher1.Path = FolderBrowserDialog1.SelectedPath
+                populateMovieList()
+                txtBatchProcess.Text = FolderBrowserDialog1.SelectedPath
+                populateMovieListBatch()
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub txtBatchProcess_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBatchProcess.Click
+        Try
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
+                txtBatchProcess.Text = FolderBrowserDialog1.SelectedPath
+                populateMovieListBatch()
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub chkUnprocessedOnlyManual_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUnprocessedOnlyManual.CheckedChanged
+        Try
+            populateMovieList()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub chkUnprocessedOnly_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkUnprocessedOnly.CheckedChanged
+        Try
+            populateMovieListBatch()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>The lists follow movie folders made, removed or renamed in the watched folder.</summary>
+    Private Sub FileSystemWatcher1_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileSystemWatcher1.Created, FileSystemWatcher1.Deleted, FileSystemWatcher1.Renamed
+        Try
+            populateMovieList()
+            populateMovieListBatch()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A movie with a sheet shows it, with its cached info; a movie without is looked up.
+    ''' </summary>
+    Private Sub lstMovies_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstMovies.SelectedIndexChanged
+        Try
+            If lstMovies.SelectedItem Is Nothing Then
+                Exit Sub
+            End If
+            Dim kvpCurrent As KeyValuePair(Of String, String) = lstMovies.SelectedItem
+            Dim sSheet As String = Path.Combine(kvpCurrent.Key, My.Settings.MovieSheetName)
+            If File.Exists(sSheet) Then
+                pnlCreateSheet.Visible = False
+                If Not pbExistingSheet.Image Is Nothing Then pbExistingSheet.Image.Dispose()
+                pbExistingSheet.Image = New Bitmap(sSheet)
+                pbExistingSheet.Visible = True
+                pnlApplyTemplate.Visible = True
+                btnRedo.Visible = True
+                If File.Exists(Path.Combine(kvpCurrent.Key, "Movie_Info.xml")) Then
+                    LoadXML(Path.Combine(kvpCurrent.Key, "Movie_Info.xml"))
+                End If
+            Else
+                lookupMovie(kvpCurrent.Value)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub lstBackdrops_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstBackdrops.SelectedIndexChanged
+        If lstBackdrops.SelectedItems.Count > 0 Then
+            Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+            pbBackdropPreview.Image = kvTemp.Key
+        End If
+    End Sub
+
+    Private Sub lstPoster_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstPoster.SelectedIndexChanged
+        If Not lstPoster.SelectedItem Is Nothing Then
+            Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstPoster.SelectedItem
+            pbPosterPreview.Image = kvTemp.Key
+        End If
+    End Sub
+
+    Private Sub btnBackdropPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackdropPreview.Click
+        If lstBackdrops.SelectedItems.Count > 0 Then
+            Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+            PictureBox2.Image = kvTemp.Key
+            TabControl1.SelectedTab = TabPage4
+        End If
+    End Sub
+
+    Private Sub btnMoreFound_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoreFound.Click
+        Try
+            If Results.getInstance().ShowDialog(Me) = DialogResult.OK Then
+                [error] = False
+                imdbMgr.IMDbParse(Results.getInstance().SelectedLink.URL)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnIncorrectFilm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIncorrectFilm.Click
+        pnlIncorrectFilm.Visible = True
+    End Sub
+
+    Private Sub btnGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click
+        If txtOverride.Text <> "" Then
+            lookupMovie(txtOverride.Text)
+        End If
+    End Sub
+
+    Private Sub btnEditInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditInfo.Click
+        If pnlMovieInfo.Visible Then
+            pnlMovieInfo.Visible = False
+            btnEditInfo.Text = "Edit Movie Info"
+        Else
+            pnlMovieInfo.Visible = True
+            btnEditInfo.Text = "Hide Movie Info"
+            pnlMovieInfo.BringToFront()
+        End If
+    End Sub
+
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click, Button1.Click
+        Me.Close()
+    End Sub
 End Class

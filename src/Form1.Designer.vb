@@ -282,7 +282,6 @@ Partial Class Form1
         Me.lblTemplates.Size = New System.Drawing.Size(92, 13)
         Me.lblTemplates.TabIndex = 17
         Me.lblTemplates.Text = "Template To Use:"
-        Me.lblTemplates.Visible = False
         '
         'cboTemplates
         '
@@ -292,7 +291,6 @@ Partial Class Form1
         Me.cboTemplates.Name = "cboTemplates"
         Me.cboTemplates.Size = New System.Drawing.Size(177, 21)
         Me.cboTemplates.TabIndex = 16
-        Me.cboTemplates.Visible = False
         '
         'GroupBox1
         '
@@ -760,7 +758,7 @@ Partial Class Form1
         Me.lstMovies.FormattingEnabled = True
         Me.lstMovies.Location = New System.Drawing.Point(9, 104)
         Me.lstMovies.Name = "lstMovies"
-        Me.lstMovies.SelectionMode = System.Windows.Forms.SelectionMode.None
+        Me.lstMovies.SelectionMode = System.Windows.Forms.SelectionMode.One
         Me.lstMovies.Size = New System.Drawing.Size(173, 212)
         Me.lstMovies.TabIndex = 2
         '
@@ -1429,6 +1427,7 @@ Partial Class Form1
         '
         Me.pbExistingSheet.Location = New System.Drawing.Point(759, 628)
         Me.pbExistingSheet.Name = "pbExistingSheet"
+        Me.pbExistingSheet.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pbExistingSheet.Size = New System.Drawing.Size(100, 50)
         Me.pbExistingSheet.TabIndex = 19
         Me.pbExistingSheet.TabStop = False
@@ -1437,6 +1436,7 @@ Partial Class Form1
         '
         Me.pbBackdropPreview.Location = New System.Drawing.Point(185, 20)
         Me.pbBackdropPreview.Name = "pbBackdropPreview"
+        Me.pbBackdropPreview.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pbBackdropPreview.Size = New System.Drawing.Size(254, 219)
         Me.pbBackdropPreview.TabIndex = 1
         Me.pbBackdropPreview.TabStop = False
@@ -1445,6 +1445,7 @@ Partial Class Form1
         '
         Me.pbPosterPreview.Location = New System.Drawing.Point(185, 20)
         Me.pbPosterPreview.Name = "pbPosterPreview"
+        Me.pbPosterPreview.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pbPosterPreview.Size = New System.Drawing.Size(180, 198)
         Me.pbPosterPreview.TabIndex = 1
         Me.pbPosterPreview.TabStop = False
@@ -1453,6 +1454,7 @@ Partial Class Form1
         '
         Me.pbGeneratedImage.Location = New System.Drawing.Point(321, 55)
         Me.pbGeneratedImage.Name = "pbGeneratedImage"
+        Me.pbGeneratedImage.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.pbGeneratedImage.Size = New System.Drawing.Size(960, 540)
         Me.pbGeneratedImage.TabIndex = 15
         Me.pbGeneratedImage.TabStop = False

@@ -147,6 +147,15 @@ Partial Public Class Form1
     Private bmpFanArt3 As Bitmap
     Private iFanartCount As Integer = 0
 
+    ' What IMDbManager reports through: processResult, ErrorHandler, progressUpdater and their
+    ' Batch twins.
+    Public Delegate Sub functionCall(ByVal type As Integer, ByVal result As Object)
+    Public Delegate Sub errorCall(ByVal exc As Exception)
+    Public Delegate Sub progressCall(ByVal value As Integer)
+    Public Delegate Sub BatchFunctionCall(ByVal type As Integer, ByVal result As Object)
+    Public Delegate Sub BatchErrorCall(ByVal exc As Exception)
+    Public Delegate Sub BatchProgressCall(ByVal value As Integer)
+
     Private formFunctionCaller As functionCall
     Private formBatchFunctionCaller As BatchFunctionCall
     Private formErrorCaller As errorCall
