@@ -305,6 +305,8 @@ Partial Public Class Form1
             ' With no resolver, external DTDs and entities in the response are not fetched.
             reader.XmlResolver = Nothing
             doc = XDocument.Load(reader)
+            ' The connection goes back to the pool only once the response is closed.
+            response.Close()
             Dim query = From n In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie") Select n
 
             Dim mMov = Nothing
@@ -371,6 +373,7 @@ Partial Public Class Form1
             Dim reader As New XmlTextReader(postStream)
             reader.XmlResolver = Nothing
             doc = XDocument.Load(reader)
+            response.Close()
             Dim query = From n In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie") Select n
 
             Dim mMov = Nothing

@@ -27,6 +27,7 @@ Partial Public Class Form1
             Dim xReader As New System.Xml.XmlTextReader(myStream)
 
             doc = XDocument.Load(xReader)
+            response.Close()
 
             Dim xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
                          Select el
@@ -81,6 +82,7 @@ Partial Public Class Form1
             Dim xReader As New System.Xml.XmlTextReader(myStream)
 
             doc = XDocument.Load(xReader)
+            response.Close()
 
             Dim xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
                          Select el
@@ -101,6 +103,7 @@ Partial Public Class Form1
 
                 xReader = New System.Xml.XmlTextReader(myStream)
                 doc = XDocument.Load(xReader)
+                response.Close()
                 currentDoc = doc
                 xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
                          Select el
@@ -408,6 +411,14 @@ Partial Public Class Form1
         End Using
     End Function
 
+    Private Function loadXDocument(ByVal sUrl As String) As XDocument
+        Using response As System.Net.WebResponse = System.Net.WebRequest.Create(sUrl).GetResponse()
+            Dim xReader As New System.Xml.XmlTextReader(response.GetResponseStream)
+            xReader.XmlResolver = Nothing
+            Return XDocument.Load(xReader)
+        End Using
+    End Function
+
     Private Sub addBackdrop(ByVal kvBackdrop As KeyValuePair(Of Bitmap, String))
         aryBackdrops.Add(kvBackdrop)
         Dim item As New ListViewItem(Path.GetFileName(kvBackdrop.Value))
@@ -418,10 +429,7 @@ Partial Public Class Form1
     ''' <summary>Movie.getInfo for a TheMovieDB id into currentDoc, and its backdrops listed.</summary>
     Private Sub populateBackdrops(ByVal id As Integer)
         Try
-            Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, id.ToString))
-            Dim xReader As New System.Xml.XmlTextReader(request.GetResponse().GetResponseStream)
-            xReader.XmlResolver = Nothing
-            currentDoc = XDocument.Load(xReader)
+            currentDoc = loadXDocument(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, id.ToString))
             LogManual("Getting Backdrops")
             lstBackdrops.Items.Clear()
             aryBackdrops.Clear()
@@ -442,10 +450,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub populateBackdropsIMDB(ByVal sImdbId As String)
         Try
-            Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, sImdbId))
-            Dim xReader As New System.Xml.XmlTextReader(request.GetResponse().GetResponseStream)
-            xReader.XmlResolver = Nothing
-            Dim e1 As XElement = XDocument.Load(xReader).Elements("OpenSearchDescription").Elements("movies").Elements("movie").ElementAt(0)
+            Dim e1 As XElement = loadXDocument(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, sImdbId)).Elements("OpenSearchDescription").Elements("movies").Elements("movie").ElementAt(0)
             If CStr(e1).IndexOf("Nothing found") = -1 Then
                 populateBackdrops(CInt(e1.Element("id").Value))
             Else
