@@ -63,10 +63,10 @@ Module Program
             Case "imdb"
                 If parts(1) = "find" Then
                     Dim q As String = If(context.Request.QueryString("q"), "")
-                    Dim found = movies.Where(Function(m) Normalize(q) <> "" AndAlso (m.@imdb = q.Trim() OrElse Normalize(m.@name).Contains(Normalize(q))))
+                    Dim found = movies.Where(Function(m) Normalize(q) <> "" AndAlso (m.@imdb = q.Trim() OrElse Normalize(ImdbName(m)).Contains(Normalize(q))))
                     Dim sb As New StringBuilder("<html><body><h1>Find</h1><ul>")
                     For Each m In found
-                        sb.AppendFormat("<li><a class=""result"" href=""{0}imdb/title/{1}/"">{2} ({3})</a></li>", base, m.@imdb, WebUtility.HtmlEncode(m.@name), m.@year)
+                        sb.AppendFormat("<li><a class=""result"" href=""{0}imdb/title/{1}/"">{2} ({3})</a></li>", base, m.@imdb, WebUtility.HtmlEncode(ImdbName(m)), m.@year)
                     Next
                     If Not found.Any() Then sb.Append("<p>No results found.</p>")
                     Write(context, "text/html", Encoding.UTF8.GetBytes(sb.Append("</ul></body></html>").ToString()))
@@ -76,7 +76,7 @@ Module Program
                 Else
                     Dim m As XElement = movies.First(Function(x) x.@imdb = parts(2))
                     Dim sb As New StringBuilder("<html><body>")
-                    Dim fields As New Dictionary(Of String, String) From {{"id", m.@imdb}, {"title", m.@name}, {"year", m.@year}, {"plot", m.@plot}, {"rating", m.@rating & "/10"}, {"runtime", m.@runtime & " min"}}
+                    Dim fields As New Dictionary(Of String, String) From {{"id", m.@imdb}, {"title", ImdbName(m)}, {"year", m.@year}, {"plot", m.@plot}, {"rating", m.@rating & "/10"}, {"runtime", m.@runtime & " min"}}
                     For Each field In fields
                         sb.AppendFormat("<span class=""{0}"">{1}</span>", field.Key, WebUtility.HtmlEncode(field.Value))
                     Next
@@ -93,6 +93,11 @@ Module Program
                 Write(context, "text/plain", Encoding.UTF8.GetBytes("not found"))
         End Select
     End Sub
+
+    ''' <summary>IMDb may know a movie under another title than TheMovieDB.</summary>
+    Function ImdbName(ByVal m As XElement) As String
+        Return If(m.@imdbname, m.@name)
+    End Function
 
     Function Names(ByVal list As String) As IEnumerable(Of String)
         Return list.Split(","c).Select(Function(s) s.Trim()).Where(Function(s) s <> "")

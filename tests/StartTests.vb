@@ -1,0 +1,21 @@
+Public Class StartTests
+    Inherits FormTest
+
+    Public Sub New()
+        MyBase.New("Paper Lanterns", "The Silent Harbor (1998)")
+    End Sub
+
+    <Fact>
+    Public Sub MainWindowOpensWithTabsVersionSettingsAndMovies()
+        Settings.MovieSheetName = "sheet.jpg"
+        Settings.PrimarySource = "IMDB"
+        Dim form = OpenForm()
+        Assert.Equal({"Pick N' Choose", "Batch Process", "Generated Image", "Preview", "Settings"}, form.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text))
+        Assert.Equal("Version 1.0.0.0", form.lblVersion.Text)
+        Assert.Equal("sheet.jpg", form.txtMovieSheetName.Text)
+        Assert.True(form.optIMDB.Checked)
+        Assert.Equal(MoviesFolder, form.txtManualFolderSelection.Text)
+        Assert.Equal({"Paper Lanterns", "The Silent Harbor (1998)"}, Names(form.lstMovies))
+        Assert.Equal({"Paper Lanterns", "The Silent Harbor (1998)"}, Names(form.lstMoviesBatch))
+    End Sub
+End Class
