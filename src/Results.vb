@@ -6,8 +6,8 @@ Public Class Results
     Inherits System.Windows.Forms.Form
 
     Private Shared instance As Results
-    Private WithEvents lstResults As New ListBox
-    Private WithEvents btnOK As New Button
+    Friend WithEvents lstResults As New ListBox
+    Friend WithEvents btnOK As New Button
 
     Public Property SelectedLink As IMDBDLL.IMDbLink
 
