@@ -477,8 +477,8 @@ Partial Public Class Form1
                 aryPosters.Add(New KeyValuePair(Of Bitmap, String)(downloadImage(currentTitle.CoverURL), currentTitle.CoverURL))
             End If
             lstPoster.DataSource = Nothing
-            lstPoster.DataSource = aryPosters
             lstPoster.DisplayMember = "Value"
+            lstPoster.DataSource = aryPosters
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

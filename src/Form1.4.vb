@@ -735,8 +735,8 @@ Partial Public Class Form1
             If sFile <> Nothing Then
                 aryPosters.Add(New KeyValuePair(Of Bitmap, String)(New Bitmap(sFile), sFile))
                 lstPoster.DataSource = Nothing
-                lstPoster.DataSource = aryPosters
                 lstPoster.DisplayMember = "Value"
+                lstPoster.DataSource = aryPosters
                 lstPoster.SelectedIndex = aryPosters.Count - 1
             End If
         Catch ex As Exception

@@ -1,6 +1,7 @@
 Imports WDTVMovieDBGenerator
 
 ''' <summary>The Pick N' Choose tab: list the movie folders, look a movie up, and the buttons beside.</summary>
+<Collection("Program")>
 Public Class LookupTests
     Inherits FormTest
 

@@ -1,0 +1,91 @@
+Imports WDTVMovieDBGenerator
+
+''' <summary>Generate Movie Sheet, its cache and cover export, and a movie that already has a sheet.</summary>
+<Collection("Program")>
+Public Class SheetTests
+    Inherits FormTest
+
+    Public Sub New()
+        MyBase.New("Red Meridian", "The Silent Harbor (1998)")
+    End Sub
+
+    Private ReadOnly Property Movie As String
+        Get
+            Return Path.Combine(MoviesFolder, "The Silent Harbor (1998)")
+        End Get
+    End Property
+
+    Private Function LookedUp() As Form1
+        Dim form = OpenForm()
+        SelectMovie(form.lstMovies, "The Silent Harbor (1998)")
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub GenerateDrawsTheOriginalLayoutAndWritesSheetCacheAndCover()
+        Settings.ExportCover = True
+        Dim form = LookedUp()
+        form.lstBackdrops.Items(2).Selected = True
+        form.mnuFanArt1.PerformClick()
+        form.lstBackdrops.Items(1).Selected = True
+        form.txtTitle.Text = "Edited Title"
+        form.btnGenerate.PerformClick()
+
+        Assert.Same(form.TabPage2, form.TabControl1.SelectedTab)
+        Assert.Equal(New Size(1280, 720), form.PictureBox1.Image.Size)
+        Using sheet As New Bitmap(Path.Combine(Movie, "moviesheet.jpg"))
+            Assert.Equal(New Size(1280, 720), sheet.Size)
+        End Using
+        Dim info = XDocument.Load(Path.Combine(Movie, "Movie_Info.xml")).Root
+        Assert.Equal("Edited Title", info.@Title)
+        Assert.Equal("1998", info.@Year)
+        Assert.Equal("Noel Farrow", info.@Directors)
+        Assert.True(File.Exists(Path.Combine(Movie, "backdrop.jpg")))
+        Assert.True(File.Exists(Path.Combine(Movie, "cover.jpg")))
+        Assert.True(File.Exists(Path.Combine(Movie, "fanart1.jpg")))
+        Assert.False(File.Exists(Path.Combine(Movie, "fanart2.jpg")))
+        Using cover As New Bitmap(Path.Combine(Movie, "folder.jpg"))
+            Assert.Equal(New Size(400, 600), cover.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithoutCacheOrExportOnlyTheSheetIsWritten()
+        Settings.UseCache = False
+        Dim form = LookedUp()
+        form.btnGenerate.PerformClick()
+        Assert.Equal({"moviesheet.jpg"}, Directory.GetFiles(Movie).Select(AddressOf Path.GetFileName))
+    End Sub
+
+    <Fact>
+    Public Sub ASheetIsShownAndRedrawnWithTheTemplateChosenThenReDoLooksItUpAgain()
+        Dim red = MakeTemplate("Red", Color.Red)
+        Dim blue = MakeTemplate("Blue", Color.Blue)
+        Settings.UseOriginal = False
+        Settings.SavedTemplates = "*" & red & ";" & blue & ";"
+        Dim form = LookedUp()
+        Assert.True(form.cboTemplates.Visible)
+        Assert.Equal("Red", form.cboTemplates.Text)
+        form.btnGenerate.PerformClick()
+        Assert.True(PixelAt(Path.Combine(Movie, "moviesheet.jpg"), 50, 50).R > 200)
+
+        form = OpenForm()
+        SelectMovie(form.lstMovies, "The Silent Harbor (1998)")
+        Assert.True(form.pbExistingSheet.Visible)
+        Assert.True(form.pnlApplyTemplate.Visible)
+        Assert.False(form.pnlCreateSheet.Visible)
+        Assert.Equal("The Silent Harbor", form.txtTitle.Text)
+        form.btnEditMovieInfo.PerformClick()
+        Assert.Equal(New Size(480, 270), form.pbExistingSheet.Size)
+        form.btnEditMovieInfo.PerformClick()
+
+        form.cboApplyNewTemplate.SelectedIndex = 1
+        form.btnRedoWithTemplate.PerformClick()
+        Assert.True(PixelAt(Path.Combine(Movie, "moviesheet.jpg"), 50, 50).B > 200)
+
+        form.btnRedo.PerformClick()
+        Assert.True(form.pnlCreateSheet.Visible)
+        Assert.False(form.pbExistingSheet.Visible)
+        Assert.Equal(3, form.lstBackdrops.Items.Count)
+    End Sub
+End Class
