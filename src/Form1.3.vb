@@ -406,8 +406,10 @@ Partial Public Class Form1
     End Function
 
     Private Function downloadImage(ByVal sUrl As String) As Bitmap
-        Using response As System.Net.WebResponse = System.Net.WebRequest.Create(sUrl).GetResponse()
-            Return New Bitmap(response.GetResponseStream)
+        ' GDI+ reads an image from its stream as it is drawn, so a copy is kept that does not need the
+        ' response once it is closed.
+        Using response As System.Net.WebResponse = System.Net.WebRequest.Create(sUrl).GetResponse(), bmpStream As New Bitmap(response.GetResponseStream)
+            Return New Bitmap(bmpStream)
         End Using
     End Function
 
