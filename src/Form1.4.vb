@@ -101,6 +101,7 @@ Partial Public Class Form1
             txtManualLog.Text = ""
 
             lstBackdrops.Items.Clear()
+            clearFanArt()
             lstPoster.DataSource = Nothing
             pbBackdropPreview.Image = Nothing
             pbPosterPreview.Image = Nothing
@@ -569,6 +570,8 @@ Partial Public Class Form1
             Dim kvBackdrop As KeyValuePair(Of Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
             Dim kvPoster As KeyValuePair(Of Bitmap, String) = lstPoster.SelectedItem
             Cursor.Current = Cursors.WaitCursor
+            bmpVideoResolution = Nothing
+            bmpAudioFormat = Nothing
 
             If My.Settings.AnalyseMKVs = True Then
                 ' The largest video file of the movie's folder.
@@ -639,6 +642,9 @@ Partial Public Class Form1
                 bNotFoundOnIMDB = False
                 bNotFoundOnMovieDB = False
                 createdImage = Nothing
+                clearFanArt()
+                bmpVideoResolution = Nothing
+                bmpAudioFormat = Nothing
 
                 If My.Settings.PrimarySource = "IMDB" Then
                     searchIMDBBatch(sCurrentBatchMovie, 0)

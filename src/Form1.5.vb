@@ -255,6 +255,8 @@ Partial Public Class Form1
                 ' sheet is generated.
                 pbExistingSheet.Image.Dispose()
                 pbExistingSheet.Image = Nothing
+                bmpVideoResolution = Nothing
+                bmpAudioFormat = Nothing
 
 
                 If My.Settings.AnalyseMKVs = True Then

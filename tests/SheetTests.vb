@@ -24,6 +24,9 @@ Public Class SheetTests
     <Fact>
     Public Sub GenerateDrawsTheOriginalLayoutAndWritesSheetCacheAndCover()
         Settings.ExportCover = True
+        Settings.AnalyseMKVs = True
+        Settings.p1080 = Path.Combine(DataFolder, "icons", "p1080.png")
+        File.Copy(Path.Combine(DataFolder, "media", "hd1080_dts.mkv"), Path.Combine(Movie, "hd1080_dts.mkv"))
         Dim form = LookedUp()
         form.lstBackdrops.Items(2).Selected = True
         form.mnuFanArt1.PerformClick()
@@ -47,6 +50,13 @@ Public Class SheetTests
         Using cover As New Bitmap(Path.Combine(Movie, "folder.jpg"))
             Assert.Equal(New Size(400, 600), cover.Size)
         End Using
+
+        ' The next movie, with no video file and no fan art picked, carries neither from this one.
+        form.TabControl1.SelectedIndex = 0
+        SelectMovie(form.lstMovies, "Red Meridian")
+        form.btnGenerate.PerformClick()
+        Assert.False(File.Exists(Path.Combine(MoviesFolder, "Red Meridian", "fanart1.jpg")))
+        Assert.True(PixelAt(Path.Combine(MoviesFolder, "Red Meridian", "moviesheet.jpg"), 1100, 645).R < 200)
     End Sub
 
     <Fact>
