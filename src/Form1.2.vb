@@ -23,23 +23,6 @@ Partial Public Class Form1
             pbExistingSheet.Size = New Size(960, 540)
             pbExistingSheet.Visible = False
 
-            If Environment.GetCommandLineArgs.Length = 3 Then
-                Dim commandLineArgs As String() = Environment.GetCommandLineArgs()
-                Dim sMovieName As String = commandLineArgs(1)
-                Dim sFolder As String = commandLineArgs(2)
-                Me.Visible = False
-                generateSilent(sFolder, sMovieName)
-                Application.Exit()
-            Else
-                If My.Settings.DefaultFolder <> Nothing Then
-                    txtManualFolderSelection.Text = My.Settings.DefaultFolder
-                    populateMovieList()
-                    txtBatchProcess.Text = My.Settings.DefaultFolder
-                    populateMovieListBatch()
-                    FileSystemWatcher1.Path = My.Settings.DefaultFolder
-                End If
-            End If
-
             ' These handlers serve single-movie lookups; batch runs have their own set below.
             formFunctionCaller = New functionCall(AddressOf processResult)
             formErrorCaller = New errorCall(AddressOf ErrorHandler)
@@ -62,6 +45,24 @@ Partial Public Class Form1
             pnlCreateSheet.Controls.Remove(pnlMovieInfo)
             Me.Controls.Add(pnlMovieInfo)
             pnlMovieInfo.Location = New Point(701, 50)
+
+            ' The folder is listed last, so a missing default folder leaves the rest of the form set up.
+            If Environment.GetCommandLineArgs.Length = 3 Then
+                Dim commandLineArgs As String() = Environment.GetCommandLineArgs()
+                Dim sMovieName As String = commandLineArgs(1)
+                Dim sFolder As String = commandLineArgs(2)
+                Me.Visible = False
+                generateSilent(sFolder, sMovieName)
+                Application.Exit()
+            Else
+                If My.Settings.DefaultFolder <> Nothing Then
+                    txtManualFolderSelection.Text = My.Settings.DefaultFolder
+                    populateMovieList()
+                    txtBatchProcess.Text = My.Settings.DefaultFolder
+                    populateMovieListBatch()
+                    FileSystemWatcher1.Path = My.Settings.DefaultFolder
+                End If
+            End If
         Catch
             MessageBox.Show("Unable to locate you default folder.")
             txtManualFolderSelection.Text = ""
@@ -92,7 +93,12 @@ Partial Public Class Form1
                 ' branch above.
                 bNotFoundOnIMDB = True
                 LogManual("No IMDB ID found for this movie. Using TheMovieDB.org to get information.")
-                searchForMovie(lMov.Value)
+                Dim iMovieID As Integer = searchForMovie(lMov.Value)
+                If Not iMovieID = 0 Then
+                    populateBackdrops(iMovieID)
+                    populatePosters()
+                    populateMovieInfo()
+                End If
             End If
         End If
     End Sub
@@ -142,7 +148,10 @@ Partial Public Class Form1
             Else
                 bNotFoundOnIMDB = True
                 Log("No IMDB ID found for this movie. Using TheMovieDB.org to get information.")
-                searchForMovie(sCurrentBatchMovie)
+                Dim iMovieID As Integer = searchForMovie(sCurrentBatchMovie)
+                If Not iMovieID = 0 Then
+                    getMovieInfo(iMovieID)
+                End If
             End If
         End If
         ' Lets the form repaint and handle input between batch steps.
@@ -277,6 +286,13 @@ Partial Public Class Form1
                 g.DrawImage(bmpVideoResolution, rectVid)
             End If
 
+            g.Dispose()
+            fntTitle.Dispose()
+            fntSummary.Dispose()
+            fntRating.Dispose()
+            titleFormat.Dispose()
+            summaryFormat.Dispose()
+
             ' The results are kept for later saving or export.
             createdImage = bmpImage
             createdCover = bmpCover
@@ -297,7 +313,7 @@ Partial Public Class Form1
             End If
             LogManual("Getting Movie " & sTempMovieName)
 
-            Dim request As HttpWebRequest = WebRequest.Create(String.Format(My.Settings.MovieDBSearchURL, API_KEY, sMovieName))
+            Dim request As HttpWebRequest = WebRequest.Create(String.Format(My.Settings.MovieDBSearchURL, API_KEY, Uri.EscapeDataString(sMovieName)))
             Dim response As HttpWebResponse = request.GetResponse()
             Dim postStream As System.IO.Stream = response.GetResponseStream
             Dim doc As New XDocument
@@ -363,7 +379,7 @@ Partial Public Class Form1
 
             LogManual("Getting Movie " & sTempMovieName)
 
-            Dim request As HttpWebRequest = WebRequest.Create(String.Format(My.Settings.MovieDBSearchURL, API_KEY, sMovieName))
+            Dim request As HttpWebRequest = WebRequest.Create(String.Format(My.Settings.MovieDBSearchURL, API_KEY, Uri.EscapeDataString(sMovieName)))
             Dim response As HttpWebResponse = request.GetResponse()
             Log("Requesting Search Response")
             Dim postStream As System.IO.Stream = response.GetResponseStream
@@ -398,7 +414,7 @@ Partial Public Class Form1
                 End If
             Next
 
-            If Not mMov Is Nothing Then
+            If Not mMov Is Nothing AndAlso mMov.Element("imdb_id")?.Value <> Nothing Then
                 Log("Movie ID " & mMov.Element("id").Value & " found. Exact Match=" & bExactMatch.ToString)
                 Return mMov.Element("imdb_id").Value()
             Else
@@ -408,6 +424,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Return "0"
         End Try
     End Function
 

@@ -52,15 +52,13 @@ Partial Public Class Form1
 
             ' ElementAtOrDefault gives Nothing when there is no original backdrop. Reading its
             ' attribute then throws, and the error ends up in the message box.
-            request = DirectCast(System.Net.WebRequest.Create(xQuery2.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
-            response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
-            Dim bmpBackdrop As New Bitmap(response.GetResponseStream)
+            Dim bmpBackdrop As Bitmap = downloadImage(xQuery2.ElementAtOrDefault(0).Attribute("url").Value)
 
             Log("Getting Poster")
-            request = DirectCast(System.Net.WebRequest.Create(xQuery3.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
-            response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
-            Dim bmpPoster As New Bitmap(response.GetResponseStream)
+            Dim bmpPoster As Bitmap = downloadImage(xQuery3.ElementAtOrDefault(0).Attribute("url").Value)
             Log("Generating Image")
+            ' Kept for the batch to cache with the sheet, as getMovieInfoIMDB does.
+            bmpBatchBackdrop = bmpBackdrop
             generateImage(bmpPoster, bmpBackdrop, sTitle, sSummary, sRunTime, sRating)
 
         Catch ex As Exception
@@ -111,7 +109,7 @@ Partial Public Class Form1
             End If
 
             txtTitle.Text = title.Title
-            txtSummary.Text = title.Plot.Replace("|", "")
+            txtSummary.Text = title.Plot?.Replace("|", "")
             txtRating.Text = title.Rating
             txtRunTime.Text = title.Runtime
             Dim skipMovie As Boolean = False
@@ -204,10 +202,7 @@ Partial Public Class Form1
                 End If
             Else
                 Log("Getting Backdrop")
-                request = DirectCast(System.Net.WebRequest.Create(xQuery2.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
-
-                response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
-                bmpBackdrop = New Bitmap(response.GetResponseStream)
+                bmpBackdrop = downloadImage(xQuery2.ElementAtOrDefault(0).Attribute("url").Value)
                 If iFanartCount > 0 Then
                     'Collect Art
                     Dim xqueryFanartResults = From jel In xQuery.Elements("images").Elements("image")
@@ -220,16 +215,15 @@ Partial Public Class Form1
                     For i = 0 To iFanartCount
                         If xqueryFanartResults.Count > i Then
                             Log("Getting Fanart " + (i + 1).ToString)
-                            request = DirectCast(System.Net.WebRequest.Create(xqueryFanartResults(i).Attribute("url").Value), System.Net.HttpWebRequest)
-                            response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+                            Dim bmpFanArt As Bitmap = downloadImage(xqueryFanartResults(i).Attribute("url").Value)
                             ' Only indexes 0 to 2 have a slot to land in.
                             Select Case i
                                 Case 0
-                                    bmpFanArt1 = New Bitmap(response.GetResponseStream)
+                                    bmpFanArt1 = bmpFanArt
                                 Case 1
-                                    bmpFanArt2 = New Bitmap(response.GetResponseStream)
+                                    bmpFanArt2 = bmpFanArt
                                 Case 2
-                                    bmpFanArt3 = New Bitmap(response.GetResponseStream)
+                                    bmpFanArt3 = bmpFanArt
                             End Select
 
                         End If
@@ -241,9 +235,7 @@ Partial Public Class Form1
             If xQuery3.Count = 0 Then
                 If title.CoverURL <> Nothing Then
                     Log("No Poster available on theMovieDB.org for this movie. Attempting to get IMDB Poster")
-                    request = DirectCast(System.Net.WebRequest.Create(title.CoverURL), System.Net.HttpWebRequest)
-                    response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
-                    createdCover = New Bitmap(response.GetResponseStream)
+                    createdCover = downloadImage(title.CoverURL)
                 Else
                     Log("No Posters available on either IMDB or theMovieDB.org.Skipping Movie")
                     skipMovie = True
@@ -252,9 +244,7 @@ Partial Public Class Form1
 
             Else
                 Log("Getting Poster")
-                request = DirectCast(System.Net.WebRequest.Create(xQuery3.ElementAtOrDefault(0).Attribute("url").Value), System.Net.HttpWebRequest)
-                response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
-                createdCover = New Bitmap(response.GetResponseStream)
+                createdCover = downloadImage(xQuery3.ElementAtOrDefault(0).Attribute("url").Value)
 
             End If
             If Not skipMovie Then
@@ -311,6 +301,9 @@ Partial Public Class Form1
             If iRetryCount < 10 Then
                 iRetryCount += 1
                 Log(webEx.Message + vbCrLf + "Retrying " + iRetryCount.ToString + " of 10.")
+                txtActors.Text = ""
+                txtGenres.Text = ""
+                txtDirectors.Text = ""
                 getMovieInfoIMDB(title)
             Else
                 Log(webEx.Message + vbCrLf + " I have tried 10 times to get this movie and it isnt happening. Sorry :(")
@@ -325,10 +318,10 @@ Partial Public Class Form1
     ''' <summary>
     ''' Removes the first "(" through the first ")" inclusive. For "Alien (1979)", left is 6, right
     ''' is 11 and total is 5, so 6 characters go and "Alien " is left with its trailing space. A
-    ''' name with no "(" returns "".
+    ''' name with no "(" is returned as it is.
     ''' </summary>
     Private Function stripMovieName(ByVal sMovieName As String) As String
-        Dim sGoodName As String = ""
+        Dim sGoodName As String = sMovieName
         Dim iBracketLeft As Integer = 0
         Dim iBracketRight As Integer = 0
         Dim iBracketTotal As Integer = 0
@@ -498,7 +491,7 @@ Partial Public Class Form1
         If Not currentDoc Is Nothing Then
             e1 = currentDoc.Elements("OpenSearchDescription").Elements("movies").Elements("movie").FirstOrDefault
         End If
-        If Not currentTitle Is Nothing AndAlso (e1 Is Nothing OrElse e1.Element("imdb_id").Value = currentTitle.ID) Then
+        If Not currentTitle Is Nothing AndAlso (e1 Is Nothing OrElse e1.Element("imdb_id").Value.Equals(currentTitle.ID)) Then
             txtTitle.Text = currentTitle.Title
             txtYear.Text = currentTitle.Year
             txtSummary.Text = currentTitle.Plot

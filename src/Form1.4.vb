@@ -37,7 +37,7 @@ Partial Public Class Form1
 
     Private Sub txtDTS_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDTS.Enter
 
-        ' OpenFileDialog1 is reused here, so FileName still holds the last file picked through it.
+        OpenFileDialog1 = New OpenFileDialog()
         Dim th As New Thread(AddressOf OpenFileDialog1.ShowDialog)
         th.SetApartmentState(ApartmentState.STA)
         th.IsBackground = True
@@ -52,7 +52,7 @@ Partial Public Class Form1
 
     Private Sub txt720_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt720.Enter
 
-
+        OpenFileDialog1 = New OpenFileDialog()
         Dim th As New Thread(AddressOf OpenFileDialog1.ShowDialog)
         th.SetApartmentState(ApartmentState.STA)
         th.IsBackground = True
@@ -67,7 +67,7 @@ Partial Public Class Form1
 
     Private Sub txt1080_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1080.Enter
 
-
+        OpenFileDialog1 = New OpenFileDialog()
         Dim th As New Thread(AddressOf OpenFileDialog1.ShowDialog)
         th.SetApartmentState(ApartmentState.STA)
         th.IsBackground = True
@@ -299,10 +299,11 @@ Partial Public Class Form1
                     gr.DrawImage(bmpRating, desRec3)
                     gr.DrawImage(bmpRating, desRec4)
                     gr.DrawImage(bmpRating, desRec5)
+                    gr.Dispose()
 
-                    ' The rating text is split on "/" and its first part is parsed with the
-                    ' current culture.
-                    Dim iRatingNum As Double = CDbl(((txtRating.Text).Split("/"))(0))
+                    ' The rating text is split on "/" and its first part is read with a dot
+                    ' decimal whatever the culture; no rating reads as 0.
+                    Dim iRatingNum As Double = Val(((txtRating.Text).Split("/"))(0))
                     ' 12 pixels per rating point, so "7.5/10" gives 7.5 * 10 * 1.2 = 90 px, and 10
                     ' fills the whole 120 px strip of five stars.
                     Dim iPercentage As Double = iRatingNum * 10 * 1.2
@@ -326,18 +327,21 @@ Partial Public Class Form1
                 Dim fontSize As Integer = CInt(sFontFamily(1))
                 Dim fontStyle As Integer = 0
 
-                ' Exactly nine comma-separated parts are needed for style flags to be read. Only
-                ' the first "True" applies, so styles never combine; 1, 2, 4 and 8 are Bold,
-                ' Italic, Underline and Strikeout.
+                ' Exactly nine comma-separated parts are needed for style flags to be read. Each
+                ' "True" adds its style, so styles combine; 1, 2, 4 and 8 are Bold, Italic,
+                ' Underline and Strikeout.
                 If sFontFamily.Length = 9 Then
                     If sFontFamily(2) = "True" Then
                         fontStyle = 1
-                    ElseIf sFontFamily(3) = "True" Then
-                        fontStyle = 2
-                    ElseIf sFontFamily(4) = "True" Then
-                        fontStyle = 4
-                    ElseIf sFontFamily(5) = "True" Then
-                        fontStyle = 8
+                    End If
+                    If sFontFamily(3) = "True" Then
+                        fontStyle += 2
+                    End If
+                    If sFontFamily(4) = "True" Then
+                        fontStyle += 4
+                    End If
+                    If sFontFamily(5) = "True" Then
+                        fontStyle += 8
                     End If
                 End If
 
@@ -450,12 +454,11 @@ Partial Public Class Form1
 
                 If Not txt.Attribute("Text").Value.IndexOf("%RUNTIME%") = -1 Then
                     'Remove "min" from text value to make text wrapping consistance
-                    sText = txt.Attribute("Text").Value.Replace("%RUNTIME%", txtRunTime.Text.Replace("min", ""))
+                    sText = sText.Replace("%RUNTIME%", txtRunTime.Text.Replace("min", ""))
                 End If
 
                 If Not txt.Attribute("Text").Value.IndexOf("%RATING%") = -1 Then
-                    ' Like %RUNTIME%, this rebuilds sText from the raw Text attribute.
-                    sText = txt.Attribute("Text").Value.Replace("%RATING%", txtRating.Text)
+                    sText = sText.Replace("%RATING%", txtRating.Text)
                 End If
 
                 If txt.Attribute("Multiline").Value.Equals("False") And txt.Attribute("AutoSize").Value.Equals("False") Then
@@ -473,7 +476,7 @@ Partial Public Class Form1
 
                             ' Characters are dropped one at a time until the text fits in the box
                             ' width minus the width of "...", leaving room for the ellipsis.
-                            Do While TextRenderer.MeasureText(sText, font, New Drawing.Size(rectReplace.Width, rectReplace.Height)).Width > (rectReplace.Width - Measure.Width)
+                            Do While sText.Length > 0 AndAlso TextRenderer.MeasureText(sText, font, New Drawing.Size(rectReplace.Width, rectReplace.Height)).Width > (rectReplace.Width - Measure.Width)
                                 sText = sText.Substring(0, sText.Length - iCharacterCount)
                                 bTrunc = True
                             Loop
@@ -510,9 +513,12 @@ Partial Public Class Form1
                 g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                 g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
                 g.DrawString(sText, font, _textColor, rectReplace, _format)
+                font.Dispose()
+                _textColor.Dispose()
 
             Next
 
+            g.Dispose()
             Application.DoEvents()
 
             Return bmpApplyTemplate

@@ -186,6 +186,7 @@ Partial Public Class Form1
             ' file.
             xmlFile.XmlResolver = Nothing
             xDoc = xDoc.Load(xmlFile)
+            xmlFile.Close()
 
             'Get the Movie_Info node.
             Dim movieInfoNode = From p In xDoc.Elements("Movie") Select p
@@ -251,9 +252,7 @@ Partial Public Class Form1
                     bmpFanArt3 = Nothing
                 End If
 
-                ' The existing sheet image must not be Nothing here, or Dispose raises and no
-                ' sheet is generated.
-                pbExistingSheet.Image.Dispose()
+                If Not pbExistingSheet.Image Is Nothing Then pbExistingSheet.Image.Dispose()
                 pbExistingSheet.Image = Nothing
                 bmpVideoResolution = Nothing
                 bmpAudioFormat = Nothing

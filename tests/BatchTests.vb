@@ -4,7 +4,7 @@ Public Class BatchTests
     Inherits FormTest
 
     Public Sub New()
-        MyBase.New("Nowhere Film", "Paper Lanterns", "The Silent Harbor (1998)")
+        MyBase.New("Nowhere Film", "Paper Lanterns", "Quiet Field", "Salt Road", "The Silent Harbor (1998)")
     End Sub
 
     <Theory>
@@ -20,9 +20,13 @@ Public Class BatchTests
         Assert.True(File.Exists(Path.Combine(MoviesFolder, "The Silent Harbor (1998)", "moviesheet.jpg")), form.txtStatus.Text)
         Assert.True(File.Exists(Path.Combine(MoviesFolder, "Paper Lanterns", "moviesheet.jpg")))
         Assert.True(File.Exists(Path.Combine(MoviesFolder, "Paper Lanterns", "Movie_Info.xml")))
+        ' IMDb has no plot for Salt Road; TheMovieDB has no IMDb id for Quiet Field.
+        Assert.True(File.Exists(Path.Combine(MoviesFolder, "Salt Road", "moviesheet.jpg")))
+        Dim quiet = Path.Combine(MoviesFolder, "Quiet Field")
+        Assert.True(Math.Abs(CInt(PixelAt(Path.Combine(quiet, "backdrop.jpg"), 1270, 20).B) - PixelAt(Path.Combine(quiet, "moviesheet.jpg"), 1270, 20).B) < 40)
         Assert.False(File.Exists(Path.Combine(MoviesFolder, "Nowhere Film", "moviesheet.jpg")))
         Assert.Contains("No movie sheet made for Nowhere Film", form.txtStatus.Text)
-        Assert.Equal("Done: 3 movies", form.lblStatus.Text)
+        Assert.Equal("Done: 5 movies", form.lblStatus.Text)
         Assert.NotNull(form.pbGeneratedImage.Image)
 
         form.chkUnprocessedOnly.Checked = True

@@ -43,6 +43,9 @@ Public MustInherit Class FormTest
     Protected ReadOnly MoviesFolder As String = Path.Combine(Path.GetTempPath(), "wdtv-tests-" & Guid.NewGuid().ToString("N"))
     Friend ReadOnly Forms As New List(Of WDTVMovieDBGenerator.Form1)
     Public Shared ReadOnly DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+    ''' <summary>The texts of the message boxes that the program showed; each is closed at once, as OK does.</summary>
+    Protected ReadOnly Messages As New List(Of String)
+    Private WithEvents MessageCloser As New Timer With {.Interval = 50, .Enabled = True}
 
     Protected Sub New(ParamArray movies As String())
         Settings.Reset()
@@ -87,6 +90,13 @@ Public MustInherit Class FormTest
         Return Path.Combine(folder, "Template.xml")
     End Function
 
+    Private Sub MessageCloser_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles MessageCloser.Tick
+        For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+            Messages.Add(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+            box.Close()
+        Next
+    End Sub
+
     Protected Shared Function PixelAt(ByVal file As String, ByVal x As Integer, ByVal y As Integer) As Color
         Using bmp As New Bitmap(file)
             Return bmp.GetPixel(x, y)
@@ -94,6 +104,7 @@ Public MustInherit Class FormTest
     End Function
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        MessageCloser.Dispose()
         For Each form In Forms
             form.Dispose()
         Next

@@ -6,7 +6,7 @@ Public Class LookupTests
     Inherits FormTest
 
     Public Sub New()
-        MyBase.New("Glass Orchard", "Nowhere Film", "Paper Lanterns", "Red Meridian", "The Silent Harbor (1998)", "Winter Ferry")
+        MyBase.New("Glass Orchard", "Nowhere Film", "Paper Lanterns", "Quiet Field", "Red Meridian", "The Silent Harbor (1998)", "Winter Ferry")
     End Sub
 
     Private Function Lookup(ByVal source As String, ByVal movie As String) As Form1
@@ -58,6 +58,21 @@ Public Class LookupTests
     <Theory>
     <InlineData("MovieDB")>
     <InlineData("IMDB")>
+    Public Sub AMovieWithoutAnIMDbIdIsFilledFromTheMovieDB(ByVal source As String)
+        ' A movie shown first from its sheet and cached info.
+        Dim harbor = Path.Combine(MoviesFolder, "The Silent Harbor (1998)")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sample", "Movie_Info.xml"), Path.Combine(harbor, "Movie_Info.xml"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sample", "backdrop.jpg"), Path.Combine(harbor, "moviesheet.jpg"))
+        Dim form = Lookup(source, "The Silent Harbor (1998)")
+        SelectMovie(form.lstMovies, "Quiet Field")
+        Assert.Empty(Messages)
+        Assert.Equal("Quiet Field", form.txtTitle.Text)
+        Assert.Equal(1, form.lstBackdrops.Items.Count)
+    End Sub
+
+    <Theory>
+    <InlineData("MovieDB")>
+    <InlineData("IMDB")>
     Public Sub AMovieNeitherSourceKnowsEndsTheSearch(ByVal source As String)
         Dim form = Lookup(source, "Nowhere Film")
         Assert.Contains("Movie could not be found on IMDB or theMovieDB.org", form.txtManualLog.Text)
@@ -91,6 +106,7 @@ Public Class LookupTests
         form.btnGo.PerformClick()
         Assert.Equal("Glass Orchard", form.txtTitle.Text)
         Assert.Equal(1, form.lstBackdrops.Items.Count)
+        Assert.Contains("Getting Movie Glass Orchard", form.txtManualLog.Text)
     End Sub
 
     <Fact>
@@ -121,10 +137,10 @@ Public Class LookupTests
     Public Sub ShowUnprocessedOnlyLeavesOutFoldersWithASheet()
         File.WriteAllText(Path.Combine(MoviesFolder, "Paper Lanterns", Settings.MovieSheetName), "")
         Dim form = OpenForm()
-        Assert.Equal(6, form.lstMovies.Items.Count)
+        Assert.Equal(7, form.lstMovies.Items.Count)
         form.chkUnprocessedOnlyManual.Checked = True
         Assert.DoesNotContain("Paper Lanterns", Names(form.lstMovies))
-        Assert.Equal(5, form.lstMovies.Items.Count)
+        Assert.Equal(6, form.lstMovies.Items.Count)
         form.chkUnprocessedOnly.Checked = True
         Assert.DoesNotContain("Paper Lanterns", Names(form.lstMoviesBatch))
     End Sub

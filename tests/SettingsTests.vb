@@ -37,6 +37,33 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub CancellingAnIconPickerKeepsItsField()
+        Dim form = OpenForm()
+        form.TabControl1.SelectedTab = form.TabPage5
+        For Each box In {form.txtDTS, form.txt720, form.txt1080}
+            ' What an earlier pick through the dialog left in it.
+            form.OpenFileDialog1.FileName = Path.Combine(DataFolder, "icons", "dolby.png")
+            Threading.ThreadPool.QueueUserWorkItem(AddressOf CancelFileDialog)
+            form.ActiveControl = box
+            Assert.Equal("", box.Text)
+        Next
+        Assert.Equal("", Settings.DTSPath & Settings.p720 & Settings.p1080)
+    End Sub
+
+    ''' <summary>Presses Cancel on the file dialog that a picker shows on a thread of its own.</summary>
+    Private Shared Sub CancelFileDialog(ByVal state As Object)
+        Dim dialog As Form = Nothing
+        Do While dialog Is Nothing
+            Threading.Thread.Sleep(100)
+            Try
+                dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Text = "Open" AndAlso f.Visible)
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+        dialog.Invoke(Sub() CType(dialog.CancelButton, Button).PerformClick())
+    End Sub
+
+    <Fact>
     Public Sub TemplatesAreAddedWithAPreviewMadeDefaultRemovedOrLeftForTheOriginal()
         ' The program draws the preview from the Sample folder beside the running executable.
         Dim sample = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Sample")

@@ -72,12 +72,25 @@ Public Class SheetTests
         Dim red = MakeTemplate("Red", Color.Red)
         Dim blue = MakeTemplate("Blue", Color.Blue)
         Settings.UseOriginal = False
-        Settings.SavedTemplates = "*" & red & ";" & blue & ";"
+        Settings.SavedTemplates = "*" & red & ";" & blue & ";" & Path.Combine(MoviesFolder & "-templates", "Gone", "Template.xml") & ";"
         Dim form = LookedUp()
         Assert.True(form.cboTemplates.Visible)
         Assert.Equal("Red", form.cboTemplates.Text)
+        ' No year, and a culture whose decimal mark is a comma.
+        form.txtYear.Text = ""
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         form.btnGenerate.PerformClick()
-        Assert.True(PixelAt(Path.Combine(Movie, "moviesheet.jpg"), 50, 50).R > 200)
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Using sheet As New Bitmap(Path.Combine(Movie, "moviesheet.jpg"))
+            Assert.True(sheet.GetPixel(50, 50).R > 200)
+            ' The rating 7.4 fills 89 of the 120 px star strip, and "%YEAR%%RATING%" reads "7.4".
+            Assert.True(sheet.GetPixel(450, 570).R > 200)
+            Assert.True(sheet.GetPixel(500, 570).R < 200)
+            Dim green = Function(x0 As Integer, x1 As Integer) Enumerable.Range(x0, x1 - x0).Any(Function(x) Enumerable.Range(640, 35).Any(Function(y) sheet.GetPixel(x, y).G > 200 AndAlso sheet.GetPixel(x, y).R < 100))
+            Assert.True(green(700, 740))
+            Assert.False(green(780, 900))
+        End Using
 
         form = OpenForm()
         SelectMovie(form.lstMovies, "The Silent Harbor (1998)")
@@ -92,6 +105,12 @@ Public Class SheetTests
         form.cboApplyNewTemplate.SelectedIndex = 1
         form.btnRedoWithTemplate.PerformClick()
         Assert.True(PixelAt(Path.Combine(Movie, "moviesheet.jpg"), 50, 50).B > 200)
+        ' A template whose folder is gone fails; the next one chosen still draws the sheet.
+        form.cboApplyNewTemplate.SelectedIndex = 2
+        form.btnRedoWithTemplate.PerformClick()
+        form.cboApplyNewTemplate.SelectedIndex = 0
+        form.btnRedoWithTemplate.PerformClick()
+        Assert.True(PixelAt(Path.Combine(Movie, "moviesheet.jpg"), 50, 50).R > 200)
 
         form.btnRedo.PerformClick()
         Assert.True(form.pnlCreateSheet.Visible)

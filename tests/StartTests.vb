@@ -19,4 +19,20 @@ Public Class StartTests
         Assert.Equal({"Paper Lanterns", "The Silent Harbor (1998)"}, Names(form.lstMovies))
         Assert.Equal({"Paper Lanterns", "The Silent Harbor (1998)"}, Names(form.lstMoviesBatch))
     End Sub
+
+    <Fact>
+    Public Sub AMissingDefaultFolderIsReportedAndTheRestOfTheWindowIsStillSetUp()
+        Settings.DefaultFolder = MoviesFolder & "-gone"
+        Settings.SavedTemplates = MakeTemplate("Red", Color.Red) & ";"
+        Dim form = OpenForm()
+        Assert.Equal({"Unable to locate you default folder."}, Messages)
+        Assert.Equal("Version 1.0.0.0", form.lblVersion.Text)
+        Assert.Equal(1, form.lstTemplates.Items.Count)
+
+        ' A lookup that falls back to IMDb runs through the handlers that Form1_Load sets.
+        form.txtManualFolderSelection.Text = MoviesFolder
+        form.chkUnprocessedOnlyManual.Checked = True
+        SelectMovie(form.lstMovies, "Paper Lanterns")
+        Assert.Equal("Paper Lanterns", form.txtTitle.Text)
+    End Sub
 End Class

@@ -63,7 +63,7 @@ Module Program
             Case "imdb"
                 If parts(1) = "find" Then
                     Dim q As String = If(context.Request.QueryString("q"), "")
-                    Dim found = movies.Where(Function(m) Normalize(q) <> "" AndAlso (m.@imdb = q.Trim() OrElse Normalize(ImdbName(m)).Contains(Normalize(q))))
+                    Dim found = movies.Where(Function(m) Normalize(q) <> "" AndAlso m.@imdb IsNot Nothing AndAlso (m.@imdb = q.Trim() OrElse Normalize(ImdbName(m)).Contains(Normalize(q))))
                     Dim sb As New StringBuilder("<html><body><h1>Find</h1><ul>")
                     For Each m In found
                         sb.AppendFormat("<li><a class=""result"" href=""{0}imdb/title/{1}/"">{2} ({3})</a></li>", base, m.@imdb, WebUtility.HtmlEncode(ImdbName(m)), m.@year)
@@ -77,7 +77,7 @@ Module Program
                     Dim m As XElement = movies.First(Function(x) x.@imdb = parts(2))
                     Dim sb As New StringBuilder("<html><body>")
                     Dim fields As New Dictionary(Of String, String) From {{"id", m.@imdb}, {"title", ImdbName(m)}, {"year", m.@year}, {"plot", m.@plot}, {"rating", m.@rating & "/10"}, {"runtime", m.@runtime & " min"}}
-                    For Each field In fields
+                    For Each field In fields.Where(Function(f) f.Value IsNot Nothing)
                         sb.AppendFormat("<span class=""{0}"">{1}</span>", field.Key, WebUtility.HtmlEncode(field.Value))
                     Next
                     sb.AppendFormat("<img class=""cover"" src=""{0}imdb/cover/{1}.jpg"" />", base, m.@imdb)
