@@ -148,17 +148,15 @@ Partial Public Class Form1
         Try
             Dim bmpApplyTemplate As Bitmap
             Cursor.Current = Cursors.WaitCursor
-            Dim kvpCurrent As KeyValuePair(Of String, String) = lstMovies.SelectedItem
 
             'load in the template XML
-            Dim TemplateDoc As New XDocument 'template XML document
             Dim TemplateStream As New FileStream(sPath, FileMode.Open)
             Dim TemplateReader As New XmlTextReader(TemplateStream)
             ' With no resolver, DTDs and external entities named in the template file are not
             ' fetched.
             TemplateReader.XmlResolver = Nothing
 
-            TemplateDoc = XDocument.Load(TemplateReader)
+            Dim TemplateDoc As XDocument = XDocument.Load(TemplateReader)
 
             Dim text As IEnumerable(Of XElement) = From node In TemplateDoc.Elements("Template").Elements("ImageDrawTemplate").Elements("Elements").Elements("TextElement")
             Dim bitmaps As IEnumerable(Of XElement) = From node In TemplateDoc.Elements("Template").Elements("ImageDrawTemplate").Elements("Elements").Elements("ImageElement")
@@ -181,23 +179,21 @@ Partial Public Class Form1
 
             Dim bmpRating As Bitmap = Nothing
             Dim cActorSeparator As Char
+            Dim iActorMax As Integer
             'Genres
             Dim iGenreMax As Integer
+            Dim cGenreSeparator As Char
             'Rating
-            Dim iRatingMax As Integer
-            Dim cRatingSeparator As Char
             Dim sRating As String = ""
 
             For Each setting As XElement In settings
 
-                ' Despite the names, iGenreMax holds the Actors MaximumValues and limits the actor
-                ' list, while iRatingMax holds the Genres limit. Each separator string is narrowed
-                ' to its first character. If there are several Settings elements, the last one
-                ' wins.
+                ' Each separator string is narrowed to its first character. If there are several
+                ' Settings elements, the last one wins.
                 cActorSeparator = setting.Element("Actors").Attribute("Separator").Value
-                iGenreMax = setting.Element("Actors").Attribute("MaximumValues").Value
-                iRatingMax = setting.Element("Genres").Attribute("MaximumValues").Value
-                cRatingSeparator = setting.Element("Genres").Attribute("Separator").Value
+                iActorMax = setting.Element("Actors").Attribute("MaximumValues").Value
+                iGenreMax = setting.Element("Genres").Attribute("MaximumValues").Value
+                cGenreSeparator = setting.Element("Genres").Attribute("Separator").Value
                 ' "%PATH%\star.png" becomes "\star.png", which is appended to the template folder
                 ' below.
                 sRating = setting.Element("Rating").Attribute("FileName").Value.Replace("%PATH%", "")
@@ -221,14 +217,14 @@ Partial Public Class Form1
             For Each bmp As XElement In bitmaps
 
                 'Find background image
-                Dim ImageSource As New Rectangle
+                Dim rectImage As New Rectangle
 
                 If bmp.Attribute("Name").Value = "Background" Then
                     ' A Background element ignores its X, Y, Width and Height and fills the
                     ' 1280x720 canvas.
-                    ImageSource = New Rectangle(0, 0, 1280, 720)
+                    rectImage = New Rectangle(0, 0, 1280, 720)
                 Else
-                    ImageSource = New Rectangle(CInt(bmp.Attribute("X").Value), CInt(bmp.Attribute("Y").Value), CInt(bmp.Attribute("Width").Value), CInt(bmp.Attribute("Height").Value))
+                    rectImage = New Rectangle(CInt(bmp.Attribute("X").Value), CInt(bmp.Attribute("Y").Value), CInt(bmp.Attribute("Width").Value), CInt(bmp.Attribute("Height").Value))
                 End If
 
                 If bmp.Attribute("Source").Value = "File" Then
@@ -281,7 +277,7 @@ Partial Public Class Form1
                     End If
 
                     If Not bmpimage Is Nothing Then
-                        g.DrawImage(bmpimage, ImageSource)
+                        g.DrawImage(bmpimage, rectImage)
                     End If
                 ElseIf bmp.Attribute("SourceData").Value.Equals("%RATINGSTARS%") Then
 
@@ -306,9 +302,9 @@ Partial Public Class Form1
                     Dim iRatingNum As Double = Val(((txtRating.Text).Split("/"))(0))
                     ' 12 pixels per rating point, so "7.5/10" gives 7.5 * 10 * 1.2 = 90 px, and 10
                     ' fills the whole 120 px strip of five stars.
-                    Dim iPercentage As Double = iRatingNum * 10 * 1.2
-                    Dim Rating As Rectangle = ImageSource
-                    Rating.Width = iPercentage
+                    Dim iRatingWidth As Double = iRatingNum * 10 * 1.2
+                    Dim Rating As Rectangle = rectImage
+                    Rating.Width = iRatingWidth
 
                     ' Source and destination widths match, so the star strip is cropped to the
                     ' rating rather than squeezed.
@@ -323,25 +319,24 @@ Partial Public Class Form1
                 'Font
                 'fonts for bmpApplyTemplate text
                 'retrieve font
-                Dim sFontFamily() As String = txt.Attribute("Font").Value.Split(",")
-                Dim fontSize As Integer = CInt(sFontFamily(1))
+                Dim sFontParts() As String = txt.Attribute("Font").Value.Split(",")
+                Dim fontSize As Integer = CInt(sFontParts(1))
                 Dim fontStyle As Integer = 0
 
                 ' Exactly nine comma-separated parts are needed for style flags to be read. Each
-                ' "True" adds its style, so styles combine; 1, 2, 4 and 8 are Bold, Italic,
-                ' Underline and Strikeout.
-                If sFontFamily.Length = 9 Then
-                    If sFontFamily(2) = "True" Then
-                        fontStyle = 1
+                ' "True" adds its style, so styles combine.
+                If sFontParts.Length = 9 Then
+                    If sFontParts(2) = "True" Then
+                        fontStyle = Drawing.FontStyle.Bold
                     End If
-                    If sFontFamily(3) = "True" Then
-                        fontStyle += 2
+                    If sFontParts(3) = "True" Then
+                        fontStyle += Drawing.FontStyle.Italic
                     End If
-                    If sFontFamily(4) = "True" Then
-                        fontStyle += 4
+                    If sFontParts(4) = "True" Then
+                        fontStyle += Drawing.FontStyle.Underline
                     End If
-                    If sFontFamily(5) = "True" Then
-                        fontStyle += 8
+                    If sFontParts(5) = "True" Then
+                        fontStyle += Drawing.FontStyle.Strikeout
                     End If
                 End If
 
@@ -357,7 +352,7 @@ Partial Public Class Form1
                     _format.Alignment = StringAlignment.Far
                 End If
 
-                Dim font As New Font(sFontFamily(0), fontSize, fontStyle, GraphicsUnit.Point)
+                Dim font As New Font(sFontParts(0), fontSize, fontStyle, GraphicsUnit.Point)
                 Dim rectReplace As New Rectangle(CInt(txt.Attribute("X").Value), CInt(txt.Attribute("Y").Value), _
                                                  CInt(txt.Attribute("Width").Value), CInt(txt.Attribute("Height").Value))
 
@@ -390,8 +385,8 @@ Partial Public Class Form1
 
                     ' For example, with a limit of 2 and separator "/", "A, B, C" gives "A/ B",
                     ' because the entries are not trimmed before being appended.
-                    If sActors.Length > iGenreMax Then
-                        iActorLimit = iGenreMax
+                    If sActors.Length > iActorMax Then
+                        iActorLimit = iActorMax
                     Else
                         iActorLimit = sActors.Length
                     End If
@@ -414,25 +409,25 @@ Partial Public Class Form1
                         sText = sText.Replace("%ACTORS%", sbActors.ToString)
                     End If
                 End If
-                'Check if Genres found and rating limit set
+                'Check if Genres found and genre limit set
                 If Not txt.Attribute("Text").Value.IndexOf("%GENRES%") = -1 Then
 
                     Dim sbGenres As New StringBuilder
                     Dim sGenres() As String = txtGenres.Text.Split(",")
-                    Dim iRatingLimit As Integer = 0
+                    Dim iGenreLimit As Integer = 0
 
-                    If sGenres.Length > iRatingMax Then
-                        iRatingLimit = iRatingMax
+                    If sGenres.Length > iGenreMax Then
+                        iGenreLimit = iGenreMax
                     Else
-                        iRatingLimit = sGenres.Length
+                        iGenreLimit = sGenres.Length
                     End If
 
-                    For i = 0 To (iRatingLimit - 1)
+                    For i = 0 To (iGenreLimit - 1)
                         If Not sGenres(i).Trim = Nothing Then
                             If i = 0 Then
                                 sbGenres.Append(sGenres(i))
                             Else
-                                sbGenres.Append(cRatingSeparator & sGenres(i))
+                                sbGenres.Append(cGenreSeparator & sGenres(i))
                             End If
                         End If
                     Next
@@ -504,11 +499,10 @@ Partial Public Class Form1
                 'TextColor
                 Dim _textColor As New SolidBrush(ColorTranslator.FromOle(CInt(txt.Attribute("ForeColor").Value)))
                 'add transparency back to color
-                Dim f As Integer = 255
                 ' The channels are passed as (B, G, R), so red and blue trade places after
                 ' FromOle, and alpha is forced to 255. For example, a ForeColor of 255 comes back
                 ' from FromOle as pure red and is drawn as pure blue.
-                _textColor.Color = Color.FromArgb(f, _textColor.Color.B, _textColor.Color.G, _textColor.Color.R)
+                _textColor.Color = Color.FromArgb(255, _textColor.Color.B, _textColor.Color.G, _textColor.Color.R)
 
                 g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                 g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
@@ -536,11 +530,11 @@ Partial Public Class Form1
             Dim sPath As String = txtSelectTemplate.Text
             Dim sTemplatename As String = ""
 
-            Dim sTemplatePath() As String = sPath.Split(Path.DirectorySeparatorChar)
+            Dim sPathParts() As String = sPath.Split(Path.DirectorySeparatorChar)
 
             ' The template's name is its folder: "C:\Templates\Dark\Template.xml" gives "Dark". A
             ' path with no folder throws, and the error is shown below.
-            sTemplatename = sTemplatePath(sTemplatePath.Length - 2)
+            sTemplatename = sPathParts(sPathParts.Length - 2)
 
             Dim lstAddTemp As New ListViewItem()
             lstAddTemp.Text = sTemplatename 'add template name
@@ -555,12 +549,12 @@ Partial Public Class Form1
             ' Clearing DataSource first makes the combo rebind and pick up the new item.
             cboTemplates.DataSource = lstTemplates.Items
             cboTemplates.DisplayMember = "Text"
-            cboTemplates.SelectedIndex = getDefualtLocation()
+            cboTemplates.SelectedIndex = getDefaultLocation()
 
             cboApplyNewTemplate.DataSource = Nothing
             cboApplyNewTemplate.DataSource = lstTemplates.Items
             cboApplyNewTemplate.DisplayMember = "Text"
-            cboApplyNewTemplate.SelectedIndex = getDefualtLocation()
+            cboApplyNewTemplate.SelectedIndex = getDefaultLocation()
 
             previewNewTemplate(sPath)
         Catch ex As Exception
