@@ -17,27 +17,27 @@ Partial Public Class Form1
         Try
             ' The sample movie folder sits beside the executable. A preview is only drawn when its
             ' Movie_Info.xml exists, and backdrop.jpg and cover.jpg must also be there.
-            Dim sTestSource As New KeyValuePair(Of String, String)(Path.GetDirectoryName(Application.ExecutablePath) & Path.DirectorySeparatorChar & "Sample", "")
+            Dim sSampleFolder As String = Path.GetDirectoryName(Application.ExecutablePath) & Path.DirectorySeparatorChar & "Sample"
 
-            If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "Movie_Info.xml") Then
-                LoadXML(sTestSource.Key & Path.DirectorySeparatorChar & "Movie_Info.xml")
-                Dim backdropImage As Bitmap = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "backdrop.jpg")
-                Dim cover As Bitmap = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "cover.jpg")
+            If System.IO.File.Exists(sSampleFolder & Path.DirectorySeparatorChar & "Movie_Info.xml") Then
+                LoadXML(sSampleFolder & Path.DirectorySeparatorChar & "Movie_Info.xml")
+                Dim backdropImage As Bitmap = New Bitmap(sSampleFolder & Path.DirectorySeparatorChar & "backdrop.jpg")
+                Dim cover As Bitmap = New Bitmap(sSampleFolder & Path.DirectorySeparatorChar & "cover.jpg")
 
-                If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "fanart1.jpg") Then
-                    bmpFanArt1 = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "fanart1.jpg")
+                If System.IO.File.Exists(sSampleFolder & Path.DirectorySeparatorChar & "fanart1.jpg") Then
+                    bmpFanArt1 = New Bitmap(sSampleFolder & Path.DirectorySeparatorChar & "fanart1.jpg")
                 Else
                     bmpFanArt1 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "fanart2.jpg") Then
-                    bmpFanArt2 = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "fanart2.jpg")
+                If System.IO.File.Exists(sSampleFolder & Path.DirectorySeparatorChar & "fanart2.jpg") Then
+                    bmpFanArt2 = New Bitmap(sSampleFolder & Path.DirectorySeparatorChar & "fanart2.jpg")
                 Else
                     bmpFanArt2 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTestSource.Key & Path.DirectorySeparatorChar & "fanart3.jpg") Then
-                    bmpFanArt3 = New Bitmap(sTestSource.Key & Path.DirectorySeparatorChar & "fanart3.jpg")
+                If System.IO.File.Exists(sSampleFolder & Path.DirectorySeparatorChar & "fanart3.jpg") Then
+                    bmpFanArt3 = New Bitmap(sSampleFolder & Path.DirectorySeparatorChar & "fanart3.jpg")
                 Else
                     bmpFanArt3 = Nothing
                 End If
@@ -78,8 +78,8 @@ Partial Public Class Form1
             sDefaultTemplatePath = lstTemplates.Items(lstTemplates.SelectedIndices(0)).SubItems(1).Text
             lstTemplates.Items(lstTemplates.SelectedIndices(0)).SubItems(1).Text = "*" & lstTemplates.Items(lstTemplates.SelectedIndices(0)).SubItems(1).Text
             saveTemplates()
-            cboTemplates.SelectedIndex = getDefualtLocation()
-            cboApplyNewTemplate.SelectedIndex = getDefualtLocation()
+            cboTemplates.SelectedIndex = getDefaultLocation()
+            cboApplyNewTemplate.SelectedIndex = getDefaultLocation()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -100,14 +100,12 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Function getDefualtLocation()
-        Dim oItem As Object
+    Private Function getDefaultLocation()
         Try
             ' Returns the index of the first SkyBlue item, or 0 when no item is SkyBlue, because
             ' FirstOrDefault over Integer indexes yields 0. Callers then select the first
             ' template.
-            oItem = (From li As ListViewItem In (From i As Object In lstTemplates.Items Select CType(i, ListViewItem)).Where(Function(y) y.BackColor = Color.SkyBlue) Select li.Index).FirstOrDefault
-            Return oItem
+            Return (From li As ListViewItem In lstTemplates.Items Where li.BackColor = Color.SkyBlue Select li.Index).FirstOrDefault
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -120,11 +118,11 @@ Partial Public Class Form1
             For Each s As String In sLists
                 If Not s = Nothing Then
                     Dim sDisplayText As String = ""
-                    Dim sTemp() As String = s.Split(Path.DirectorySeparatorChar)
+                    Dim sPathParts() As String = s.Split(Path.DirectorySeparatorChar)
                     ' The display name is the folder that holds the template file. For example,
                     ' "C:\T\Blue\Template.xml" splits into four parts and shows "Blue". A path
                     ' with no backslash makes the index -1 and is reported by the catch.
-                    sDisplayText = sTemp(sTemp.Length - 2)
+                    sDisplayText = sPathParts(sPathParts.Length - 2)
                     Dim item As New ListViewItem
                     item.Text = sDisplayText
                     item.SubItems.Add(s)
@@ -142,21 +140,21 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveTemplate.Click
+    Private Sub btnRemoveTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveTemplate.Click
         Try
             lstTemplates.Items.RemoveAt(lstTemplates.SelectedIndices(0))
             saveTemplates()
             ' Clearing DataSource first makes the combo rebind to the changed item list. If the
-            ' removed item was the default, getDefualtLocation falls back to index 0.
+            ' removed item was the default, getDefaultLocation falls back to index 0.
             cboTemplates.DataSource = Nothing
             cboTemplates.DataSource = lstTemplates.Items
             cboTemplates.DisplayMember = "Text"
-            cboTemplates.SelectedIndex = getDefualtLocation()
+            cboTemplates.SelectedIndex = getDefaultLocation()
 
             cboApplyNewTemplate.DataSource = Nothing
             cboApplyNewTemplate.DataSource = lstTemplates.Items
             cboApplyNewTemplate.DisplayMember = "Text"
-            cboApplyNewTemplate.SelectedIndex = getDefualtLocation()
+            cboApplyNewTemplate.SelectedIndex = getDefaultLocation()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -179,42 +177,40 @@ Partial Public Class Form1
 
     Private Sub LoadXML(ByVal sXMLPath As String)
         Try
-            'Create a new XDocument object.
-            Dim xDoc As New Xml.Linq.XDocument
             Dim xmlFile As New XmlTextReader(sXMLPath)
             ' With no resolver, the reader does not fetch external DTDs or entities named in the
             ' file.
             xmlFile.XmlResolver = Nothing
-            xDoc = xDoc.Load(xmlFile)
+            Dim xDoc As Xml.Linq.XDocument = Xml.Linq.XDocument.Load(xmlFile)
             xmlFile.Close()
 
             'Get the Movie_Info node.
             Dim movieInfoNode = From p In xDoc.Elements("Movie") Select p
 
             ' The root element must be <Movie>; otherwise ElementAt(0) raises into the catch.
-            Dim moviInfoXML As Xml.Linq.XElement = movieInfoNode.ElementAt(0)
+            Dim movieInfoXML As Xml.Linq.XElement = movieInfoNode.ElementAt(0)
             currentTitle = New IMDbTitle
             With currentTitle
                 ' Title, Year, Plot, Runtime and Rating must be present. A missing one raises at
                 ' that line, so the boxes after it keep their old text.
-                txtTitle.Text = moviInfoXML.Attribute("Title").Value.ToString
-                txtYear.Text = moviInfoXML.Attribute("Year").Value.ToString
-                txtSummary.Text = moviInfoXML.Attribute("Plot").Value.ToString
-                txtRunTime.Text = moviInfoXML.Attribute("Runtime").Value.ToString
-                txtRating.Text = moviInfoXML.Attribute("Rating").Value.ToString
+                txtTitle.Text = movieInfoXML.Attribute("Title").Value
+                txtYear.Text = movieInfoXML.Attribute("Year").Value
+                txtSummary.Text = movieInfoXML.Attribute("Plot").Value
+                txtRunTime.Text = movieInfoXML.Attribute("Runtime").Value
+                txtRating.Text = movieInfoXML.Attribute("Rating").Value
 
                 ' Actors, Directors and Genres are optional. When one is absent, its box keeps the
                 ' text from the previous movie.
-                If Not moviInfoXML.Attribute("Actors") Is Nothing Then
-                    txtActors.Text = moviInfoXML.Attribute("Actors").Value.ToString
+                If Not movieInfoXML.Attribute("Actors") Is Nothing Then
+                    txtActors.Text = movieInfoXML.Attribute("Actors").Value
                 End If
 
-                If Not moviInfoXML.Attribute("Directors") Is Nothing Then
-                    txtDirectors.Text = moviInfoXML.Attribute("Directors").Value.ToString
+                If Not movieInfoXML.Attribute("Directors") Is Nothing Then
+                    txtDirectors.Text = movieInfoXML.Attribute("Directors").Value
                 End If
 
-                If Not moviInfoXML.Attribute("Genres") Is Nothing Then
-                    txtGenres.Text = moviInfoXML.Attribute("Genres").Value.ToString
+                If Not movieInfoXML.Attribute("Genres") Is Nothing Then
+                    txtGenres.Text = movieInfoXML.Attribute("Genres").Value
                 End If
 
             End With
@@ -227,27 +223,27 @@ Partial Public Class Form1
     Private Sub btnRedoWithTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRedoWithTemplate.Click
         Try
             Dim sSourcePath As String
-            Dim sTemp As KeyValuePair(Of String, String) = CType(lstMovies.SelectedItem, KeyValuePair(Of String, String))
-            If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "Movie_Info.xml") Then
-                Dim backdropImage As Bitmap = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "backdrop.jpg")
-                Dim cover As Bitmap = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "cover.jpg")
+            Dim kvpCurrent As KeyValuePair(Of String, String) = lstMovies.SelectedItem
+            If System.IO.File.Exists(kvpCurrent.Key & Path.DirectorySeparatorChar & "Movie_Info.xml") Then
+                Dim backdropImage As Bitmap = New Bitmap(kvpCurrent.Key & Path.DirectorySeparatorChar & "backdrop.jpg")
+                Dim cover As Bitmap = New Bitmap(kvpCurrent.Key & Path.DirectorySeparatorChar & "cover.jpg")
 
                 ' A missing fan-art file sets its slot to Nothing, so art from the previously
                 ' selected movie is not carried into this sheet.
-                If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "fanart1.jpg") Then
-                    bmpFanArt1 = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "fanart1.jpg")
+                If System.IO.File.Exists(kvpCurrent.Key & Path.DirectorySeparatorChar & "fanart1.jpg") Then
+                    bmpFanArt1 = New Bitmap(kvpCurrent.Key & Path.DirectorySeparatorChar & "fanart1.jpg")
                 Else
                     bmpFanArt1 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "fanart2.jpg") Then
-                    bmpFanArt2 = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "fanart2.jpg")
+                If System.IO.File.Exists(kvpCurrent.Key & Path.DirectorySeparatorChar & "fanart2.jpg") Then
+                    bmpFanArt2 = New Bitmap(kvpCurrent.Key & Path.DirectorySeparatorChar & "fanart2.jpg")
                 Else
                     bmpFanArt2 = Nothing
                 End If
 
-                If System.IO.File.Exists(sTemp.Key & Path.DirectorySeparatorChar & "fanart3.jpg") Then
-                    bmpFanArt3 = New Bitmap(sTemp.Key & Path.DirectorySeparatorChar & "fanart3.jpg")
+                If System.IO.File.Exists(kvpCurrent.Key & Path.DirectorySeparatorChar & "fanart3.jpg") Then
+                    bmpFanArt3 = New Bitmap(kvpCurrent.Key & Path.DirectorySeparatorChar & "fanart3.jpg")
                 Else
                     bmpFanArt3 = Nothing
                 End If
@@ -259,7 +255,7 @@ Partial Public Class Form1
 
 
                 If My.Settings.AnalyseMKVs = True Then
-                    Dim di As New IO.DirectoryInfo(sTemp.Key)
+                    Dim di As New IO.DirectoryInfo(kvpCurrent.Key)
 
                     Dim fi As IO.FileInfo = Nothing
 
@@ -290,7 +286,7 @@ Partial Public Class Form1
                 createdImage = ApplyTemplate(sTemplate, backdropImage, cover)
 
                 pbExistingSheet.Image = createdImage
-                createdImage.Save(sTemp.Key & Path.DirectorySeparatorChar & My.Settings.MovieSheetName, Imaging.ImageFormat.Jpeg)
+                createdImage.Save(kvpCurrent.Key & Path.DirectorySeparatorChar & My.Settings.MovieSheetName, Imaging.ImageFormat.Jpeg)
 
                 ' DoEvents lets the picture box repaint before the handler returns.
                 Application.DoEvents()
@@ -329,12 +325,12 @@ Partial Public Class Form1
 
 
             'Set up a thread for the folder browser dialog to work in. This is needed as the windows file browser only works in a single threaded apartment.
-            Dim mThread As New System.Threading.Thread(DirectCast(Sub()
-                                                                      ' Disposing the dialog runs CloseThread, which ends
-                                                                      ' this thread so the Join below can return.
-                                                                      AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
-                                                                      OpenFileDialog1.ShowDialog()
-                                                                  End Sub, System.Threading.ThreadStart))
+            Dim mThread As New System.Threading.Thread(Sub()
+                                                           ' Disposing the dialog runs CloseThread, which ends
+                                                           ' this thread so the Join below can return.
+                                                           AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                           OpenFileDialog1.ShowDialog()
+                                                       End Sub)
 
             ' The file dialog needs a single threaded apartment. Join then blocks the UI thread
             ' until the dialog is gone.
@@ -364,9 +360,9 @@ Partial Public Class Form1
                 ' holds only one colour, so giving it a second slot replaces its first mark.
                 lstBackdrops.SelectedItems(0).BackColor = Color.Blue
                 mnuFanArt1.Checked = True
-                Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
                 ' The bitmap is copied, so the slot does not share the list item's image.
-                bmpFanArt1 = New Bitmap(kvTemp.Key)
+                bmpFanArt1 = New Bitmap(kvBackdrop.Key)
             Else
                 ' Choosing slot 1 again on the item that already holds it only removes the Blue
                 ' mark.
@@ -382,8 +378,8 @@ Partial Public Class Form1
                         End If
                     Next
                     lstBackdrops.SelectedItems(0).BackColor = Color.Blue
-                    Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
-                    bmpFanArt1 = New Bitmap(kvTemp.Key)
+                    Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                    bmpFanArt1 = New Bitmap(kvBackdrop.Key)
                 End If
             End If
         Catch ex As Exception
@@ -412,8 +408,8 @@ Partial Public Class Form1
             If mnuFanArt2.Checked = False Then
                 lstBackdrops.SelectedItems(0).BackColor = Color.Red
                 mnuFanArt2.Checked = True
-                Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
-                bmpFanArt2 = New Bitmap(kvTemp.Key)
+                Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                bmpFanArt2 = New Bitmap(kvBackdrop.Key)
             Else
                 If lstBackdrops.SelectedItems(0).BackColor = Color.Red Then
                     mnuFanArt2.Checked = False
@@ -425,8 +421,8 @@ Partial Public Class Form1
                         End If
                     Next
                     lstBackdrops.SelectedItems(0).BackColor = Color.Red
-                    Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
-                    bmpFanArt2 = New Bitmap(kvTemp.Key)
+                    Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                    bmpFanArt2 = New Bitmap(kvBackdrop.Key)
                 End If
             End If
         Catch ex As Exception
@@ -439,8 +435,8 @@ Partial Public Class Form1
             If mnuFanArt3.Checked = False Then
                 lstBackdrops.SelectedItems(0).BackColor = Color.Green
                 mnuFanArt3.Checked = True
-                Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
-                bmpFanArt3 = New Bitmap(kvTemp.Key)
+                Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                bmpFanArt3 = New Bitmap(kvBackdrop.Key)
             Else
                 If lstBackdrops.SelectedItems(0).BackColor = Color.Green Then
                     mnuFanArt3.Checked = False
@@ -452,8 +448,8 @@ Partial Public Class Form1
                         End If
                     Next
                     lstBackdrops.SelectedItems(0).BackColor = Color.Green
-                    Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
-                    bmpFanArt3 = New Bitmap(kvTemp.Key)
+                    Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+                    bmpFanArt3 = New Bitmap(kvBackdrop.Key)
                 End If
             End If
         Catch ex As Exception
@@ -474,10 +470,10 @@ Partial Public Class Form1
     Private Sub txtDVDIcon_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDVDIcon.Enter
         OpenFileDialog1 = New OpenFileDialog
         OpenFileDialog1.Filter = "JPG Files (*.jpg)|*.jpg;"
-        Dim mThread As New System.Threading.Thread(DirectCast(Sub()
-                                                                  AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
-                                                                  OpenFileDialog1.ShowDialog()
-                                                              End Sub, System.Threading.ThreadStart))
+        Dim mThread As New System.Threading.Thread(Sub()
+                                                       AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                       OpenFileDialog1.ShowDialog()
+                                                   End Sub)
 
         mThread.SetApartmentState(ApartmentState.STA)
         mThread.IsBackground = True
@@ -495,10 +491,10 @@ Partial Public Class Form1
         'Browse for Xvid image
         OpenFileDialog1 = New OpenFileDialog
         ' No filter is set here, so any file type can be chosen.
-        Dim mThread As New System.Threading.Thread(DirectCast(Sub()
-                                                                  AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
-                                                                  OpenFileDialog1.ShowDialog()
-                                                              End Sub, System.Threading.ThreadStart))
+        Dim mThread As New System.Threading.Thread(Sub()
+                                                       AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                       OpenFileDialog1.ShowDialog()
+                                                   End Sub)
 
         mThread.SetApartmentState(ApartmentState.STA)
         mThread.IsBackground = True
@@ -515,10 +511,10 @@ Partial Public Class Form1
     Private Sub txtDivxIcon_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDivxIcon.Enter
         'Browse for Divx image
         OpenFileDialog1 = New OpenFileDialog
-        Dim mThread As New System.Threading.Thread(DirectCast(Sub()
-                                                                  AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
-                                                                  OpenFileDialog1.ShowDialog()
-                                                              End Sub, System.Threading.ThreadStart))
+        Dim mThread As New System.Threading.Thread(Sub()
+                                                       AddHandler OpenFileDialog1.Disposed, AddressOf CloseThread
+                                                       OpenFileDialog1.ShowDialog()
+                                                   End Sub)
 
         mThread.SetApartmentState(ApartmentState.STA)
         mThread.IsBackground = True
@@ -532,7 +528,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub TabControl1_TabIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         ' Leaving the first tab hides the info panel and restores the full 960 by 540 sheet view.
         If Not TabControl1.SelectedIndex = 0 Then
             pnlMovieInfo.Visible = False
@@ -644,22 +640,22 @@ Partial Public Class Form1
 
     Private Sub lstBackdrops_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstBackdrops.SelectedIndexChanged
         If lstBackdrops.SelectedItems.Count > 0 Then
-            Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
-            pbBackdropPreview.Image = kvTemp.Key
+            Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+            pbBackdropPreview.Image = kvBackdrop.Key
         End If
     End Sub
 
     Private Sub lstPoster_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstPoster.SelectedIndexChanged
         If Not lstPoster.SelectedItem Is Nothing Then
-            Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstPoster.SelectedItem
-            pbPosterPreview.Image = kvTemp.Key
+            Dim kvPoster As KeyValuePair(Of System.Drawing.Bitmap, String) = lstPoster.SelectedItem
+            pbPosterPreview.Image = kvPoster.Key
         End If
     End Sub
 
     Private Sub btnBackdropPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackdropPreview.Click
         If lstBackdrops.SelectedItems.Count > 0 Then
-            Dim kvTemp As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
-            PictureBox2.Image = kvTemp.Key
+            Dim kvBackdrop As KeyValuePair(Of System.Drawing.Bitmap, String) = lstBackdrops.SelectedItems(0).Tag
+            PictureBox2.Image = kvBackdrop.Key
             TabControl1.SelectedTab = TabPage4
         End If
     End Sub
