@@ -11,39 +11,35 @@ Imports IMDBDLL
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'multiple fanart members
-
     Private Function getMovieInfo(ByVal id As Integer)
         Try
-            Dim request As System.Net.HttpWebRequest
             ' The settings URL takes the API key as {0} and the id as {1}.
-            request = DirectCast(System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, id.ToString)), System.Net.HttpWebRequest)
+            Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, id.ToString))
             Log("Getting Movie Info")
-            Dim response As System.Net.HttpWebResponse = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            Dim response As System.Net.HttpWebResponse = request.GetResponse()
             Dim myStream As IO.Stream = response.GetResponseStream
 
             Log("Movie Info Received")
-            Dim doc As XDocument = New XDocument
             Dim xReader As New System.Xml.XmlTextReader(myStream)
 
-            doc = XDocument.Load(xReader)
+            Dim doc As XDocument = XDocument.Load(xReader)
             response.Close()
 
             Dim xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
                          Select el
-            Dim e1 As XElement = xQuery.ElementAt(0)
+            Dim xMovie As XElement = xQuery.ElementAt(0)
 
             Dim sTitle, sSummary, sRating, sRunTime As String
-            sTitle = e1.Element("name").Value
-            sSummary = e1.Element("overview").Value
+            sTitle = xMovie.Element("name").Value
+            sSummary = xMovie.Element("overview").Value
             ' Rounded to two decimals, e.g. "6.125" gives "6.12" under banker's rounding.
-            sRating = Math.Round(CDbl(e1.Element("rating").Value), 2).ToString
-            sRunTime = e1.Element("runtime").Value
-            Dim xQuery2 = From jel In xQuery.Elements("images").Elements("image")
+            sRating = Math.Round(CDbl(xMovie.Element("rating").Value), 2).ToString
+            sRunTime = xMovie.Element("runtime").Value
+            Dim xBackdrops = From jel In xQuery.Elements("images").Elements("image")
                           Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "backdrop"
                           Select jel
 
-            Dim xQuery3 = From jel In xQuery.Elements("images").Elements("image")
+            Dim xPosters = From jel In xQuery.Elements("images").Elements("image")
                           Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "poster"
                           Select jel
 
@@ -52,10 +48,10 @@ Partial Public Class Form1
 
             ' ElementAtOrDefault gives Nothing when there is no original backdrop. Reading its
             ' attribute then throws, and the error ends up in the message box.
-            Dim bmpBackdrop As Bitmap = downloadImage(xQuery2.ElementAtOrDefault(0).Attribute("url").Value)
+            Dim bmpBackdrop As Bitmap = downloadImage(xBackdrops.ElementAtOrDefault(0).Attribute("url").Value)
 
             Log("Getting Poster")
-            Dim bmpPoster As Bitmap = downloadImage(xQuery3.ElementAtOrDefault(0).Attribute("url").Value)
+            Dim bmpPoster As Bitmap = downloadImage(xPosters.ElementAtOrDefault(0).Attribute("url").Value)
             Log("Generating Image")
             ' Kept for the batch to cache with the sheet, as getMovieInfoIMDB does.
             bmpBatchBackdrop = bmpBackdrop
@@ -69,34 +65,32 @@ Partial Public Class Form1
     Private Function getMovieInfoIMDB(ByVal title As IMDBDLL.IMDbTitle)
         Try
             currentTitle = title
-            Dim request As System.Net.HttpWebRequest
-            request = DirectCast(System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, title.ID)), System.Net.HttpWebRequest)
+            Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, title.ID))
             Log("Getting Movie Info")
-            Dim response As System.Net.HttpWebResponse = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            Dim response As System.Net.HttpWebResponse = request.GetResponse()
             Dim myStream As IO.Stream = response.GetResponseStream
 
             Log("Movie Info Received")
-            Dim doc As XDocument = New XDocument
             Dim xReader As New System.Xml.XmlTextReader(myStream)
 
-            doc = XDocument.Load(xReader)
+            Dim doc As XDocument = XDocument.Load(xReader)
             response.Close()
 
             Dim xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
                          Select el
             ' ElementAt(0) throws when the reply has no movie element at all. The general handler
             ' at the end then logs the message.
-            Dim e1 As XElement = xQuery.ElementAt(0)
+            Dim xMovie As XElement = xQuery.ElementAt(0)
             ' CStr of an element is all of its text joined together. A reply containing "Nothing
-            ' found" means the database has no match, so e1 is cleared and every field below falls
-            ' back to the IMDb values only.
-            If CStr(e1).IndexOf("Nothing found") <> -1 Then
-                e1 = Nothing
+            ' found" means the database has no match, so xMovie is cleared and every field below
+            ' falls back to the IMDb values only.
+            If CStr(xMovie).IndexOf("Nothing found") <> -1 Then
+                xMovie = Nothing
             End If
-            If Not e1 Is Nothing Then
-                Dim sID As String = e1.Element("id").Value
-                request = DirectCast(System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, sID)), System.Net.HttpWebRequest)
-                response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
+            If Not xMovie Is Nothing Then
+                Dim sID As String = xMovie.Element("id").Value
+                request = System.Net.WebRequest.Create(String.Format(My.Settings.MovieDBGetInfoUrl, API_KEY, sID))
+                response = request.GetResponse()
                 myStream = response.GetResponseStream
 
                 xReader = New System.Xml.XmlTextReader(myStream)
@@ -105,7 +99,7 @@ Partial Public Class Form1
                 currentDoc = doc
                 xQuery = From el In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie")
                          Select el
-                e1 = xQuery.ElementAt(0)
+                xMovie = xQuery.ElementAt(0)
             End If
 
             txtTitle.Text = title.Title
@@ -119,27 +113,27 @@ Partial Public Class Form1
                 ' Turns the encoded apostrophe entity in IMDb titles back into a plain apostrophe.
                 currentTitle.Title = currentTitle.Title.Replace("&#x27;", "'")
                 txtTitle.Text = currentTitle.Title
-            ElseIf Not e1 Is Nothing Then
-                txtTitle.Text = e1.Element("name").Value
+            ElseIf Not xMovie Is Nothing Then
+                txtTitle.Text = xMovie.Element("name").Value
             End If
 
             If currentTitle.Plot <> Nothing Then
                 txtSummary.Text = currentTitle.Plot.Replace("|", "")
-            ElseIf Not e1 Is Nothing Then
-                txtSummary.Text = e1.Element("overview").Value
+            ElseIf Not xMovie Is Nothing Then
+                txtSummary.Text = xMovie.Element("overview").Value
             End If
             If currentTitle.Rating <> Nothing Then
                 txtRating.Text = currentTitle.Rating
-            ElseIf Not e1 Is Nothing Then
+            ElseIf Not xMovie Is Nothing Then
 
                 ' The rating is rounded to two decimals, e.g. "7.456" gives "7.46".
-                txtRating.Text = (Math.Round(CDbl(e1.Element("rating").Value), 2)).ToString
+                txtRating.Text = (Math.Round(CDbl(xMovie.Element("rating").Value), 2)).ToString
             End If
             If currentTitle.Runtime <> Nothing Then
                 txtRunTime.Text = currentTitle.Runtime
-            ElseIf Not e1 Is Nothing Then
+            ElseIf Not xMovie Is Nothing Then
 
-                txtRunTime.Text = e1.Element("runtime").Value
+                txtRunTime.Text = xMovie.Element("runtime").Value
             End If
             ' Names are appended to whatever the box already holds, each followed by ", ", so the
             ' text ends with a trailing ", ".
@@ -182,17 +176,17 @@ Partial Public Class Form1
 
             End If
 
-            Dim xQuery2 = From jel In xQuery.Elements("images").Elements("image")
+            Dim xBackdrops = From jel In xQuery.Elements("images").Elements("image")
                           Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "backdrop"
                           Select jel
 
-            Dim xQuery3 = From jel In xQuery.Elements("images").Elements("image")
+            Dim xPosters = From jel In xQuery.Elements("images").Elements("image")
                           Where jel.Attribute("size").Value = "original" AndAlso jel.Attribute("type").Value = "poster"
                           Select jel
             Dim bmpBackdrop As Bitmap = Nothing
             ' With no original backdrop, the DefaultBackdrop file is used. Without that setting
             ' the movie is skipped, but the poster is still fetched below.
-            If xQuery2.Count = 0 Then
+            If xBackdrops.Count = 0 Then
                 If My.Settings.DefaultBackdrop <> Nothing Then
                     Log("No Backdrops available from theMovieDB.org. Using Default.")
                     bmpBackdrop = New Bitmap(My.Settings.DefaultBackdrop)
@@ -202,7 +196,7 @@ Partial Public Class Form1
                 End If
             Else
                 Log("Getting Backdrop")
-                bmpBackdrop = downloadImage(xQuery2.ElementAtOrDefault(0).Attribute("url").Value)
+                bmpBackdrop = downloadImage(xBackdrops.ElementAtOrDefault(0).Attribute("url").Value)
                 If iFanartCount > 0 Then
                     'Collect Art
                     Dim xqueryFanartResults = From jel In xQuery.Elements("images").Elements("image")
@@ -232,7 +226,7 @@ Partial Public Class Form1
             End If
             ' When the database has no poster, the IMDb cover URL is the only fallback. Without it
             ' the movie is skipped.
-            If xQuery3.Count = 0 Then
+            If xPosters.Count = 0 Then
                 If title.CoverURL <> Nothing Then
                     Log("No Poster available on theMovieDB.org for this movie. Attempting to get IMDB Poster")
                     createdCover = downloadImage(title.CoverURL)
@@ -244,7 +238,7 @@ Partial Public Class Form1
 
             Else
                 Log("Getting Poster")
-                createdCover = downloadImage(xQuery3.ElementAtOrDefault(0).Attribute("url").Value)
+                createdCover = downloadImage(xPosters.ElementAtOrDefault(0).Attribute("url").Value)
 
             End If
             If Not skipMovie Then
@@ -342,7 +336,7 @@ Partial Public Class Form1
 
     Private Sub Log(ByVal sMsg As String)
         Try
-            txtStatus.AppendText(sMsg + Chr(13) + Chr(10))
+            txtStatus.AppendText(sMsg + vbCrLf)
 
             ' The web calls block the UI thread, so this pumps messages to let the status box
             ' repaint. Other queued UI events can run here too.
@@ -355,7 +349,7 @@ Partial Public Class Form1
 
     Private Sub LogManual(ByVal sMsg As String)
         Try
-            txtManualLog.AppendText(sMsg + Chr(13) + Chr(10))
+            txtManualLog.AppendText(sMsg + vbCrLf)
             Application.DoEvents()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -445,9 +439,9 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub populateBackdropsIMDB(ByVal sImdbId As String)
         Try
-            Dim e1 As XElement = loadXDocument(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, sImdbId)).Elements("OpenSearchDescription").Elements("movies").Elements("movie").ElementAt(0)
-            If CStr(e1).IndexOf("Nothing found") = -1 Then
-                populateBackdrops(CInt(e1.Element("id").Value))
+            Dim xMovie As XElement = loadXDocument(String.Format(My.Settings.MovieDBIMDBLookup, API_KEY, sImdbId)).Elements("OpenSearchDescription").Elements("movies").Elements("movie").ElementAt(0)
+            If CStr(xMovie).IndexOf("Nothing found") = -1 Then
+                populateBackdrops(CInt(xMovie.Element("id").Value))
             Else
                 currentDoc = Nothing
                 lstBackdrops.Items.Clear()
@@ -487,11 +481,11 @@ Partial Public Class Form1
         For Each txt As TextBox In {txtTitle, txtYear, txtSummary, txtRunTime, txtRating, txtGenres, txtActors, txtDirectors}
             txt.Text = ""
         Next
-        Dim e1 As XElement = Nothing
+        Dim xMovie As XElement = Nothing
         If Not currentDoc Is Nothing Then
-            e1 = currentDoc.Elements("OpenSearchDescription").Elements("movies").Elements("movie").FirstOrDefault
+            xMovie = currentDoc.Elements("OpenSearchDescription").Elements("movies").Elements("movie").FirstOrDefault
         End If
-        If Not currentTitle Is Nothing AndAlso (e1 Is Nothing OrElse e1.Element("imdb_id").Value.Equals(currentTitle.ID)) Then
+        If Not currentTitle Is Nothing AndAlso (xMovie Is Nothing OrElse xMovie.Element("imdb_id").Value.Equals(currentTitle.ID)) Then
             txtTitle.Text = currentTitle.Title
             txtYear.Text = currentTitle.Year
             txtSummary.Text = currentTitle.Plot
@@ -500,15 +494,15 @@ Partial Public Class Form1
             txtGenres.Text = String.Join(", ", currentTitle.Genres)
             txtActors.Text = String.Join(", ", currentTitle.Actors.Select(Function(a) a.Name))
             txtDirectors.Text = String.Join(", ", currentTitle.Directors.Select(Function(d) d.Name))
-        ElseIf Not e1 Is Nothing Then
-            txtTitle.Text = e1.Element("name").Value
-            txtYear.Text = Strings.Left(e1.Element("released").Value, 4)
-            txtSummary.Text = e1.Element("overview").Value
-            txtRunTime.Text = e1.Element("runtime").Value
-            txtRating.Text = e1.Element("rating").Value
-            txtGenres.Text = String.Join(", ", From jel In e1.Elements("categories").Elements("category") Select jel.Attribute("name").Value)
-            txtActors.Text = String.Join(", ", From jel In e1.Elements("cast").Elements("person") Where jel.Attribute("job").Value = "Actor" Select jel.Attribute("name").Value)
-            txtDirectors.Text = String.Join(", ", From jel In e1.Elements("cast").Elements("person") Where jel.Attribute("job").Value = "Director" Select jel.Attribute("name").Value)
+        ElseIf Not xMovie Is Nothing Then
+            txtTitle.Text = xMovie.Element("name").Value
+            txtYear.Text = Strings.Left(xMovie.Element("released").Value, 4)
+            txtSummary.Text = xMovie.Element("overview").Value
+            txtRunTime.Text = xMovie.Element("runtime").Value
+            txtRating.Text = xMovie.Element("rating").Value
+            txtGenres.Text = String.Join(", ", From jel In xMovie.Elements("categories").Elements("category") Select jel.Attribute("name").Value)
+            txtActors.Text = String.Join(", ", From jel In xMovie.Elements("cast").Elements("person") Where jel.Attribute("job").Value = "Actor" Select jel.Attribute("name").Value)
+            txtDirectors.Text = String.Join(", ", From jel In xMovie.Elements("cast").Elements("person") Where jel.Attribute("job").Value = "Director" Select jel.Attribute("name").Value)
         End If
     End Sub
 

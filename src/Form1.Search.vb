@@ -78,9 +78,8 @@ Partial Public Class Form1
         ' Only this exact message starts the fallback; any other error just sets the flag.
         If exc.Message = "No results found!" Then
             LogManual("Cannot find current movie on IMDB")
-            Dim lMov As KeyValuePair(Of String, String) = lstMovies.SelectedItem
-            Dim sMovieId As String = ""
-            sMovieId = searchForMovieIMDBId(lMov.Value)
+            Dim kvpCurrent As KeyValuePair(Of String, String) = lstMovies.SelectedItem
+            Dim sMovieId As String = searchForMovieIMDBId(kvpCurrent.Value)
             ' Once both sources have failed, no further search is started, which ends the fallback
             ' chain.
             If bNotFoundOnIMDB And bNotFoundOnMovieDB Then
@@ -93,7 +92,7 @@ Partial Public Class Form1
                 ' branch above.
                 bNotFoundOnIMDB = True
                 LogManual("No IMDB ID found for this movie. Using TheMovieDB.org to get information.")
-                Dim iMovieID As Integer = searchForMovie(lMov.Value)
+                Dim iMovieID As Integer = searchForMovie(kvpCurrent.Value)
                 If Not iMovieID = 0 Then
                     populateBackdrops(iMovieID)
                     populatePosters()
@@ -118,13 +117,12 @@ Partial Public Class Form1
                     imdbMgr.IMDbParse(imdbSearchResults(0).URL)
                     btnMoreFound.Visible = False
                 Else
-                    Dim searchResults As List(Of IMDBDLL.IMDbLink) = result
                     Results.getInstance().setResults(result)
                     btnMoreFound.Visible = True
                     ' The first link is parsed now and the rest are counted, e.g. 4 links show "3
                     ' More Found...".
-                    btnMoreFound.Text = (searchResults.Count - 1) & " More Found..."
-                    imdbMgr.IMDbParse(searchResults(0).URL)
+                    btnMoreFound.Text = (imdbSearchResults.Count - 1) & " More Found..."
+                    imdbMgr.IMDbParse(imdbSearchResults(0).URL)
                 End If
             End If
         End If
@@ -138,8 +136,7 @@ Partial Public Class Form1
         [error] = True
         If exc.Message = "No results found!" Then
             Log("Cannot find current movie on IMDB")
-            Dim sMovieId As String = ""
-            sMovieId = searchForMovieIMDBId(sCurrentBatchMovie)
+            Dim sMovieId As String = searchForMovieIMDBId(sCurrentBatchMovie)
             If bNotFoundOnIMDB And bNotFoundOnMovieDB Then
                 Log("Movie could not be found on IMDB or theMovieDB.org.Your out of luck mate.")
             ElseIf sMovieId <> "0" Then
@@ -315,12 +312,11 @@ Partial Public Class Form1
 
             Dim request As HttpWebRequest = WebRequest.Create(String.Format(My.Settings.MovieDBSearchURL, API_KEY, Uri.EscapeDataString(sMovieName)))
             Dim response As HttpWebResponse = request.GetResponse()
-            Dim postStream As System.IO.Stream = response.GetResponseStream
-            Dim doc As New XDocument
-            Dim reader As New XmlTextReader(postStream)
+            Dim responseStream As System.IO.Stream = response.GetResponseStream
+            Dim reader As New XmlTextReader(responseStream)
             ' With no resolver, external DTDs and entities in the response are not fetched.
             reader.XmlResolver = Nothing
-            doc = XDocument.Load(reader)
+            Dim doc As XDocument = XDocument.Load(reader)
             ' The connection goes back to the pool only once the response is closed.
             response.Close()
             Dim query = From n In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie") Select n
@@ -382,13 +378,12 @@ Partial Public Class Form1
             Dim request As HttpWebRequest = WebRequest.Create(String.Format(My.Settings.MovieDBSearchURL, API_KEY, Uri.EscapeDataString(sMovieName)))
             Dim response As HttpWebResponse = request.GetResponse()
             Log("Requesting Search Response")
-            Dim postStream As System.IO.Stream = response.GetResponseStream
+            Dim responseStream As System.IO.Stream = response.GetResponseStream
             Log("Response Received")
 
-            Dim doc As New XDocument
-            Dim reader As New XmlTextReader(postStream)
+            Dim reader As New XmlTextReader(responseStream)
             reader.XmlResolver = Nothing
-            doc = XDocument.Load(reader)
+            Dim doc As XDocument = XDocument.Load(reader)
             response.Close()
             Dim query = From n In doc.Elements("OpenSearchDescription").Elements("movies").Elements("movie") Select n
 
