@@ -1,7 +1,7 @@
 Namespace My
 
-    'NOTE: This file is auto-generated; do not modify it directly. The settings and their
-    ' defaults are listed again in app.config.
+    'NOTE: This file is auto-generated; do not modify it directly. The defaults are here;
+    ' the URL settings (application scope) are listed again in app.config.
     <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
      Global.System.Configuration.SettingsProviderAttribute(GetType(Global.System.Configuration.LocalFileSettingsProvider))>  _
     Partial Friend NotInheritable Class MySettings
